@@ -14,6 +14,6 @@ Module Run
         ' overwritten.
         If Not IO.File.Exists(Application.StartupPath & "\cr95hf.dll") Then EstraiFileRes_To(Application.StartupPath & "\cr95hf.dll", My.Resources.ResourceFile.CR95HF)
 
-        FormRTD.ShowDialog()
+        My.Application.Run(args)
     End Sub
 End Module

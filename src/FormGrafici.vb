@@ -1,0 +1,3 @@
+Public Class FormGrafici
+    Inherits System.Windows.Forms.Form
+End Class

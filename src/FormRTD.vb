@@ -1,0 +1,3 @@
+Public Class FormRTD
+    Inherits System.Windows.Forms.Form
+End Class

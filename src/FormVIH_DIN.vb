@@ -1,0 +1,3 @@
+Public Class FormVIH_DIN
+    Inherits System.Windows.Forms.Form
+End Class
