@@ -1,0 +1,47 @@
+Imports System.Globalization
+Imports System.Threading
+
+''' <summary>
+''' Runs every test body on one UI thread that pumps messages for the whole run, as the program
+''' does, with the it-IT culture that FormRUN_Load sets.
+''' </summary>
+Public Module Ui
+    Private host As Form
+
+    Public Sub Run(ByVal body As Action)
+        If host Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
+                                    Thread.CurrentThread.CurrentUICulture = New CultureInfo("it-IT")
+                                    host = New Form With {.ShowInTaskbar = False, .Opacity = 0}
+                                    AddHandler host.Load, Sub() ready.Set()
+                                    Application.Run(host)
+                                End Sub)
+            t.IsBackground = True
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            ready.WaitOne()
+        End If
+        Dim failure As Exception = Nothing
+        host.Invoke(Sub()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            failure = ex
+                        End Try
+                    End Sub)
+        If failure IsNot Nothing Then Throw failure
+    End Sub
+
+    ''' <summary>Pumps messages until the condition holds or the seconds run out.</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 10) As Boolean
+        Dim limit = DateTime.Now.AddSeconds(seconds)
+        Do Until condition()
+            If DateTime.Now > limit Then Return False
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Return True
+    End Function
+End Module
