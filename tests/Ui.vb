@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports System.Linq
 Imports System.Threading
 
 ''' <summary>
@@ -44,4 +45,32 @@ Public Module Ui
         Loop
         Return True
     End Function
+
+    ''' <summary>
+    ''' Waits for a window of type T, opened by start or by the program itself (modally, as the
+    ''' launcher does), runs check on it from inside its own message loop, then closes and disposes it.
+    ''' </summary>
+    Public Sub WithModal(Of T As Form)(ByVal check As Action(Of T), Optional ByVal start As Action = Nothing)
+        Dim failure As Exception = Nothing
+        Dim shown As T = Nothing
+        Dim poll As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler poll.Tick, Sub()
+                                  shown = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                  If shown Is Nothing Then Return
+                                  poll.Stop()
+                                  Try
+                                      check(shown)
+                                  Catch ex As Exception
+                                      failure = ex
+                                  End Try
+                                  shown.Close()
+                              End Sub
+        poll.Start()
+        If start IsNot Nothing Then start()
+        Dim closed = WaitFor(Function() shown IsNot Nothing AndAlso Not shown.Visible)
+        poll.Dispose()
+        If shown IsNot Nothing Then shown.Dispose()
+        If failure IsNot Nothing Then Throw failure
+        Assert.True(closed, GetType(T).Name & " was not shown")
+    End Sub
 End Module

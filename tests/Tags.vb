@@ -1,0 +1,70 @@
+Imports System.IO
+
+''' <summary>
+''' Tag files for the reader stand-in: 8 bytes of UID, the IC kind, then block b at offset 9 + 4b.
+''' Headers and parameters carry CRCs made by the program's own RFID.CalcolaCheckCRC16.
+''' </summary>
+Public Module Tags
+    Public ReadOnly FieldPath As String = Path.Combine(Path.GetTempPath(), "rfprogrammer-test.tag")
+    Public Const UidText As String = "E0022B0011223344"
+
+    ''' <summary>Plugs the reader in and puts a tag holding the given blocks in the field.</summary>
+    Public Sub Put(ByVal kind As Byte, ByVal blocks As Dictionary(Of Integer, Byte()))
+        Dim mem(9 + 4 * 2048 - 1) As Byte
+        For i = 9 To mem.Length - 1
+            mem(i) = &HFF
+        Next
+        For i = 0 To 7
+            mem(i) = Convert.ToByte(UidText.Substring(2 * i, 2), 16)
+        Next
+        mem(8) = kind
+        For Each b In blocks
+            Array.Copy(b.Value, 0, mem, 9 + 4 * b.Key, b.Value.Length)
+        Next
+        File.WriteAllBytes(FieldPath, mem)
+        Environment.SetEnvironmentVariable("CR95HF_TAG", FieldPath)
+    End Sub
+
+    Public Sub TakeOut()
+        File.Delete(FieldPath)
+    End Sub
+
+    Public Function Block(ByVal b As Integer, ByVal n As Integer) As Byte()
+        Dim data(4 * n - 1) As Byte
+        Using f = File.OpenRead(FieldPath)
+            f.Seek(9 + 4 * b, SeekOrigin.Begin)
+            f.Read(data, 0, data.Length)
+        End Using
+        Return data
+    End Function
+
+    ''' <summary>Stores the CRC of bytes 0 to n-1 in bytes n and n+1, high byte first.</summary>
+    Public Function WithCrc(ByVal data() As Byte, ByVal n As Integer) As Byte()
+        Dim crc As UShort = RFID.CalcolaCheckCRC16(data, n)
+        data(n) = crc >> 8
+        data(n + 1) = crc And 255
+        Return data
+    End Function
+
+    ''' <summary>Blocks 0-5: 30, model id, 00, revision, calibration data, CRC of bytes 0 to crcLen-1.</summary>
+    Public Function Header(ByVal id As Byte, ByVal revision As Byte, Optional ByVal crcLen As Integer = 16) As Byte()
+        Dim h() As Byte = {&H30, id, 0, revision, 1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 255, 255, 255, 255}
+        Return WithCrc(h, crcLen)
+    End Function
+
+    ''' <summary>The TX402 parameter image of blocks 32-37, as FormRTDTCH writes it.</summary>
+    Public Function Tx402Params(ByVal type As Byte, ByVal flags As Byte, ByVal startT As Short, ByVal stopT As Short, ByVal timelog As UShort) As Byte()
+        Dim p(23) As Byte
+        p(0) = type : p(1) = flags
+        Dim words() As Integer = {4000, 20000, startT, stopT, 32768, 0, timelog}
+        For i = 0 To words.Length - 1
+            p(2 + 2 * i) = (words(i) >> 8) And 255
+            p(3 + 2 * i) = words(i) And 255
+        Next
+        p(16) = 1 : p(17) = 0
+        For i = 20 To 23
+            p(i) = 255
+        Next
+        Return WithCrc(p, 18)
+    End Function
+End Module
