@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 
 ''' <summary>
 ''' Tag files for the reader stand-in: 8 bytes of UID, the IC kind, then block b at offset 9 + 4b.
@@ -66,5 +67,15 @@ Public Module Tags
             p(i) = 255
         Next
         Return WithCrc(p, 18)
+    End Function
+
+    ''' <summary>A trend log that has not wrapped: 00 00, two skipped bytes, the samples, then 80 00.</summary>
+    Public Function TrendLog(ByVal ParamArray samples() As Short) As Byte()
+        Dim log As New List(Of Byte) From {0, 0, 0, 0}
+        For Each v In samples.Concat({CShort(-32768)})
+            log.Add((v >> 8) And 255)
+            log.Add(v And 255)
+        Next
+        Return log.ToArray()
     End Function
 End Module
