@@ -78,4 +78,9 @@ Public Module Tags
         Next
         Return log.ToArray()
     End Function
+
+    ''' <summary>The 16-bit value at bytes i and i+1, high byte first.</summary>
+    Public Function Word(ByVal data() As Byte, ByVal i As Integer) As Integer
+        Return CInt(data(i)) << 8 Or data(i + 1)
+    End Function
 End Module

@@ -13,8 +13,6 @@ Public Module Ui
         If host Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim t As New Thread(Sub()
-                                    Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
-                                    Thread.CurrentThread.CurrentUICulture = New CultureInfo("it-IT")
                                     host = New Form With {.ShowInTaskbar = False, .Opacity = 0}
                                     AddHandler host.Load, Sub() ready.Set()
                                     Application.Run(host)
@@ -26,6 +24,9 @@ Public Module Ui
         End If
         Dim failure As Exception = Nothing
         host.Invoke(Sub()
+                        ' Set here: Invoke runs the body under the calling thread's culture.
+                        Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
+                        Thread.CurrentThread.CurrentUICulture = New CultureInfo("it-IT")
                         Try
                             body()
                         Catch ex As Exception
@@ -72,5 +73,19 @@ Public Module Ui
         If shown IsNot Nothing Then shown.Dispose()
         If failure IsNot Nothing Then Throw failure
         Assert.True(closed, GetType(T).Name & " was not shown")
+    End Sub
+
+    ''' <summary>Opens a new window of type T, runs body on it, then closes it and takes the tag out.</summary>
+    Public Sub WithWindow(Of T As {Form, New})(ByVal body As Action(Of T))
+        Run(Sub()
+                Dim w As New T()
+                w.Show()
+                Try
+                    body(w)
+                Finally
+                    w.Close()
+                    Tags.TakeOut()
+                End Try
+            End Sub)
     End Sub
 End Module
