@@ -169,13 +169,11 @@ Public Class FormGraficiVIH
 
     Private Sub CheckBoxScale_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBoxScale.CheckedChanged
 
-        ' Both states set the same maximum; only scale breaks change.
+        ' Only scale breaks change; the maximum stays the one Load set.
         If CheckBoxScale.Checked Then
-            Chart1.ChartAreas(0).AxisY.Maximum = RFID.ConfRD.stop_t / 10
             Chart1.ChartAreas(0).AxisY.ScaleBreakStyle.Enabled = True
         Else
 
-            Chart1.ChartAreas(0).AxisY.Maximum = RFID.ConfRD.stop_t / 10
             Chart1.ChartAreas(0).AxisY.ScaleBreakStyle.Enabled = False
         End If
     End Sub

@@ -83,4 +83,27 @@ Public Module Tags
     Public Function Word(ByVal data() As Byte, ByVal i As Integer) As Integer
         Return CInt(data(i)) << 8 Or data(i + 1)
     End Function
+
+    ''' <summary>The TXDIN402 parameter image of blocks 32-37, as FormVIH_DIN writes it.</summary>
+    Public Function VihParams(ByVal input As Byte, ByVal flags As Byte, ByVal startVih As Integer, ByVal stopVih As Integer) As Byte()
+        Dim p = Tx402Params(input, flags, 0, 0, 10)
+        p(6) = startVih >> 8 : p(7) = startVih And 255
+        p(8) = stopVih >> 8 : p(9) = stopVih And 255
+        p(16) = 0
+        Return WithCrc(p, 18)
+    End Function
+
+    ''' <summary>The TXDIN402 table of blocks 40-50: points of output (uA) and input, CRC of bytes 0-41.</summary>
+    Public Function Table(ByVal ParamArray points()() As Integer) As Byte()
+        Dim t(43) As Byte
+        For i = 1 To 41
+            t(i) = 255
+        Next
+        t(0) = points.Length
+        For i = 0 To points.Length - 1
+            t(1 + 4 * i) = points(i)(0) >> 8 : t(2 + 4 * i) = points(i)(0) And 255
+            t(3 + 4 * i) = points(i)(1) >> 8 : t(4 + 4 * i) = points(i)(1) And 255
+        Next
+        Return WithCrc(t, 42)
+    End Function
 End Module

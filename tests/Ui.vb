@@ -88,4 +88,26 @@ Public Module Ui
                 End Try
             End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Runs action, closing every message box that it opens as a user would; returns their captions.
+    ''' </summary>
+    Public Function AnswerMessageBoxes(ByVal action As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim poll As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler poll.Tick, Sub()
+                                  For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible And Not before.Contains(x)).ToList()
+                                      captions.Add(box.Text)
+                                      box.Close()
+                                  Next
+                              End Sub
+        poll.Start()
+        Try
+            action()
+        Finally
+            poll.Dispose()
+        End Try
+        Return captions
+    End Function
 End Module
