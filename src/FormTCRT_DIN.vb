@@ -1452,8 +1452,8 @@ Public Class FormTCRT_DIN
 
     ''' <summary>
     ''' The limits depend on TipoSens, so the sensor type must be chosen first. For the start value,
-    ''' anything outside the limits or unparsable becomes the lower limit. For the stop value, the
-    ''' text box is tested and anything outside or unparsable becomes the upper limit.
+    ''' anything outside the limits or unparsable becomes the lower limit. For the stop value,
+    ''' anything outside or unparsable becomes the upper limit.
     ''' </summary>
     Function Range(ByVal val As String, ByVal From As Boolean) As String
 
@@ -1474,10 +1474,10 @@ Public Class FormTCRT_DIN
             End Try
         Else
             Try
-                If CDbl(TextBoxstop_t.Text) < LowVal Then
+                If CDbl(val) < LowVal Then
                     Return HigVal.ToString
                 End If
-                If CDbl(TextBoxstop_t.Text) > HigVal Then
+                If CDbl(val) > HigVal Then
                     Return HigVal.ToString
                 End If
 

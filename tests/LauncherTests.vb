@@ -58,4 +58,30 @@ Public Class LauncherTests
                          Assert.True(Ui.WaitFor(Function() f.LabelTune.Text = "10/10 - 100%"), f.LabelTune.Text)
                      End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TemperatureUnitIsKeptAcrossStarts()
+        Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
+        Try
+            WithLauncher(Sub(f) f.RadioButton2.PerformClick())
+            Assert.False(RFID.celsius)
+            RFID.celsius = True
+            WithLauncher(Sub(f)
+                             Assert.True(f.RadioButton2.Checked)
+                             Assert.False(RFID.celsius)
+                         End Sub)
+        Finally
+            WithLauncher(Sub(f) f.RadioButton1.PerformClick())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ModelButtonOpensItsWindowAndClosesTheLauncher()
+        Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
+        Ui.Run(Sub()
+                   Dim f As New FormRUN()
+                   f.Show()
+                   Ui.WithModal(Of FormTCRT_DIN)(Sub(w) Assert.True(f.IsDisposed), AddressOf f.Button4.PerformClick)
+               End Sub)
+    End Sub
 End Class

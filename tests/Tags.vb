@@ -10,13 +10,13 @@ Public Module Tags
     Public Const UidText As String = "E0022B0011223344"
 
     ''' <summary>Plugs the reader in and puts a tag holding the given blocks in the field.</summary>
-    Public Sub Put(ByVal kind As Byte, ByVal blocks As Dictionary(Of Integer, Byte()))
+    Public Sub Put(ByVal kind As Byte, ByVal blocks As Dictionary(Of Integer, Byte()), Optional ByVal uid As String = UidText)
         Dim mem(9 + 4 * 2048 - 1) As Byte
         For i = 9 To mem.Length - 1
             mem(i) = &HFF
         Next
         For i = 0 To 7
-            mem(i) = Convert.ToByte(UidText.Substring(2 * i, 2), 16)
+            mem(i) = Convert.ToByte(uid.Substring(2 * i, 2), 16)
         Next
         mem(8) = kind
         For Each b In blocks
@@ -105,5 +105,28 @@ Public Module Tags
             t(3 + 4 * i) = points(i)(1) >> 8 : t(4 + 4 * i) = points(i)(1) And 255
         Next
         Return WithCrc(t, 42)
+    End Function
+
+    ''' <summary>The RTD/PTC-NTC parameter image of blocks 32-37, as FormPTC writes it.</summary>
+    Public Function PtcParams(ByVal typeAndFlags As Byte, ByVal startT As Short, ByVal stopT As Short, ByVal timelog As UShort) As Byte()
+        Dim t = Tx402Params(0, 0, startT, stopT, timelog)
+        Dim p(23) As Byte
+        p(0) = 255 : p(1) = 255 : p(2) = 255 : p(3) = 255
+        p(5) = typeAndFlags
+        Array.Copy(t, 2, p, 6, 14)
+        p(22) = 255 : p(23) = 255
+        Return WithCrc(p, 20)
+    End Function
+
+    ''' <summary>A wrapped trend log: 00 01, two skipped bytes, then count samples 0, 1, 2 ... tenths, 80 00 at sample marker.</summary>
+    Public Function WrappedLog(ByVal count As Integer, ByVal marker As Integer) As Byte()
+        Dim log(3 + 2 * count) As Byte
+        log(1) = 1
+        For i = 0 To count - 1
+            Dim v = If(i = marker, &H8000, i)
+            log(4 + 2 * i) = v >> 8
+            log(5 + 2 * i) = v And 255
+        Next
+        Return log
     End Function
 End Module
