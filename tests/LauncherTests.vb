@@ -1,8 +1,7 @@
 Public Class LauncherTests
     Private Shared Sub WithLauncher(ByVal body As Action(Of FormRUN))
         Ui.Run(Sub()
-                   Dim f As New FormRUN()
-                   f.Show()
+                   Dim f = Ui.Launcher()
                    Try
                        body(f)
                    Finally
@@ -62,25 +61,28 @@ Public Class LauncherTests
     <Fact>
     Public Sub TemperatureUnitIsKeptAcrossStarts()
         Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
-        Try
-            WithLauncher(Sub(f) f.RadioButton2.PerformClick())
-            Assert.False(RFID.celsius)
-            RFID.celsius = True
-            WithLauncher(Sub(f)
-                             Assert.True(f.RadioButton2.Checked)
-                             Assert.False(RFID.celsius)
-                         End Sub)
-        Finally
-            WithLauncher(Sub(f) f.RadioButton1.PerformClick())
-        End Try
+        Ui.Run(Sub()
+                   Dim f = Ui.Launcher()
+                   f.RadioButton2.PerformClick()
+                   f.Close()
+                   RFID.celsius = True
+                   f = New FormRUN()
+                   f.Show()
+                   Try
+                       Assert.True(f.RadioButton2.Checked)
+                       Assert.False(RFID.celsius)
+                   Finally
+                       f.RadioButton1.PerformClick()
+                       f.Close()
+                   End Try
+               End Sub)
     End Sub
 
     <Fact>
     Public Sub ModelButtonOpensItsWindowAndClosesTheLauncher()
         Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
         Ui.Run(Sub()
-                   Dim f As New FormRUN()
-                   f.Show()
+                   Dim f = Ui.Launcher()
                    Ui.WithModal(Of FormTCRT_DIN)(Sub(w) Assert.True(f.IsDisposed), AddressOf f.Button4.PerformClick)
                End Sub)
     End Sub

@@ -9,8 +9,7 @@ Public Class Tx401Tests
     Public Sub LauncherOpensTheTx401WindowWithItsValues()
         PutTx401(Tags.Header(&H39, 102), Params)
         Ui.Run(Sub()
-                   Dim f As New FormRUN()
-                   f.Show()
+                   Dim f = Ui.Launcher()
                    Try
                        Ui.WithModal(Of FormRTD)(Sub(w)
                                                     Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))

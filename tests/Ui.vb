@@ -110,4 +110,12 @@ Public Module Ui
         End Try
         Return captions
     End Function
+
+    ''' <summary>A new launcher, shown, set to °C as the other tests expect.</summary>
+    Public Function Launcher() As FormRUN
+        Dim f As New FormRUN()
+        f.Show()
+        f.RadioButton1.PerformClick()
+        Return f
+    End Function
 End Module

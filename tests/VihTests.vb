@@ -14,8 +14,7 @@ Public Class VihTests
     Public Sub LauncherOpensTheTxdin402WindowWithItsTable()
         PutVih(Tags.VihParams(0, &H58, 0, 10000), Tags.Table({4000, 0}, {12000, 2000}, {20000, 10000}))
         Ui.Run(Sub()
-                   Dim f As New FormRUN()
-                   f.Show()
+                   Dim f = Ui.Launcher()
                    Try
                        Ui.WithModal(Of FormVIH_DIN)(Sub(w)
                                                         Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
