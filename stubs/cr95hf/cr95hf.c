@@ -169,10 +169,10 @@ int CR95HFDll_SendReceive(const unsigned char *cmd, unsigned char *reply)
         }
     } else if ((kind == 0 && c[0] == 0x0A && c[1] == 0x23 && parse_hex(cmd, c, 5) == 5) ||
                (kind == 1 && c[0] == 0x02 && c[1] == 0x33 && parse_hex(cmd, c, 6) == 6)) {
-        /* Read n+1 blocks from a two-byte address, low byte first. */
+        /* Read n+1 blocks from a two-byte address, low byte first, where the answer fits. */
         addr = c[2] | (c[3] << 8);
         count = c[4] + 1;
-        if (addr + count <= BLOCKS) {
+        if (addr + count <= BLOCKS && 2 * (1 + 4 * count + 5) < REPLY_SIZE) {
             memset(resp + 1, 0xFF, 4 * count);
             fseek(f, HEADER + 4L * addr, SEEK_SET);
             if (fread(resp + 1, 1, 4 * count, f) < (size_t)(4 * count))
