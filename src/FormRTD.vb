@@ -113,7 +113,7 @@ Public Class FormRTD
 
     ''' <summary>
     ''' RFIDMode selects what each tick does: 0 read and show, 1 edit with no tag access, 2 write, 3
-    ''' download the trend log, 4 log downloaded, 5 count UID reads.
+    ''' download the trend log, 4 log downloaded.
     ''' </summary>
     Private Sub TimerUSB_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerUSB.Tick
 
