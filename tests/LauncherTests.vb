@@ -1,20 +1,8 @@
 Public Class LauncherTests
-    Private Shared Sub WithLauncher(ByVal body As Action(Of FormRUN))
-        Ui.Run(Sub()
-                   Dim f = Ui.Launcher()
-                   Try
-                       body(f)
-                   Finally
-                       f.Close()
-                       Tags.TakeOut()
-                   End Try
-               End Sub)
-    End Sub
-
     <Fact>
     Public Sub NoReaderShowsProgrammerNotConnected()
         Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
-        WithLauncher(Sub(f)
+        Ui.WithLauncher(Sub(f)
                          Assert.True(Ui.WaitFor(Function() f.LabelRDOK.Visible))
                          Assert.Equal("Warning : PROGRAMMER not connected", f.LabelRDOK.Text)
                      End Sub)
@@ -23,7 +11,7 @@ Public Class LauncherTests
     <Fact>
     Public Sub Tx402TagOpensTheTx402WindowWithItsValues()
         Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3A, 102)}, {32, Tags.Tx402Params(1, &H58, -300, 1200, 60)}})
-        WithLauncher(Sub(f)
+        Ui.WithLauncher(Sub(f)
                          Ui.WithModal(Of FormRTDTCH)(Sub(w)
                                                          Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
                                                          Tags.TakeOut()
@@ -42,7 +30,7 @@ Public Class LauncherTests
         Dim broken = Tags.Header(&H3A, 102)
         broken(17) = broken(17) Xor 1
         Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, broken}})
-        WithLauncher(Sub(f)
+        Ui.WithLauncher(Sub(f)
                          Assert.True(Ui.WaitFor(Function() f.LabelRDOK.Text = "!!! Warning: Calibration Fault !!!"))
                          Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3E, 102)}})
                          Assert.True(Ui.WaitFor(Function() f.LabelRDOK.Text = "!!! Hardware ID  Unknown !!!"))
@@ -52,7 +40,7 @@ Public Class LauncherTests
     <Fact>
     Public Sub RfidMeterCountsReads()
         Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3E, 102)}})
-        WithLauncher(Sub(f)
+        Ui.WithLauncher(Sub(f)
                          f.CheckBoxTune.Checked = True
                          Assert.True(Ui.WaitFor(Function() f.LabelTune.Text = "10/10 - 100%"), f.LabelTune.Text)
                      End Sub)

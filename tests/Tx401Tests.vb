@@ -8,26 +8,20 @@ Public Class Tx401Tests
     <Fact>
     Public Sub LauncherOpensTheTx401WindowWithItsValues()
         PutTx401(Tags.Header(&H39, 102), Params)
-        Ui.Run(Sub()
-                   Dim f = Ui.Launcher()
-                   Try
-                       Ui.WithModal(Of FormRTD)(Sub(w)
-                                                    Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
-                                                    Tags.TakeOut()
-                                                    Assert.Equal("READ TX401 OK", f.LabelRDOK.Text)
-                                                    Assert.Equal("TX401 V4.1", w.Text)
-                                                    Assert.True(w.RadioButtonNI100.Checked)
-                                                    Assert.True(w.RadioButton3w.Checked)
-                                                    Assert.Equal("-30,0", w.TextBoxstart_t.Text)
-                                                    Assert.Equal("150,0", w.TextBoxstop_t.Text)
-                                                    Assert.True(w.GroupBox1.Visible)
-                                                    Assert.Equal("NI100_3W / F_Low", w.DataGridView1.Rows(0).Cells(1).Value)
-                                                End Sub)
-                   Finally
-                       f.Close()
-                       Tags.TakeOut()
-                   End Try
-               End Sub)
+        Ui.WithLauncher(Sub(f)
+                         Ui.WithModal(Of FormRTD)(Sub(w)
+                                                      Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
+                                                      Tags.TakeOut()
+                                                      Assert.Equal("READ TX401 OK", f.LabelRDOK.Text)
+                                                      Assert.Equal("TX401 V4.1", w.Text)
+                                                      Assert.True(w.RadioButtonNI100.Checked)
+                                                      Assert.True(w.RadioButton3w.Checked)
+                                                      Assert.Equal("-30,0", w.TextBoxstart_t.Text)
+                                                      Assert.Equal("150,0", w.TextBoxstop_t.Text)
+                                                      Assert.True(w.GroupBox1.Visible)
+                                                      Assert.Equal("NI100_3W / F_Low", w.DataGridView1.Rows(0).Cells(1).Value)
+                                                  End Sub)
+                         End Sub)
     End Sub
 
     <Fact>

@@ -118,4 +118,17 @@ Public Module Ui
         f.RadioButton1.PerformClick()
         Return f
     End Function
+
+    ''' <summary>Runs body on a new launcher, then closes it and takes the tag out.</summary>
+    Public Sub WithLauncher(ByVal body As Action(Of FormRUN))
+        Run(Sub()
+                Dim f = Launcher()
+                Try
+                    body(f)
+                Finally
+                    f.Close()
+                    Tags.TakeOut()
+                End Try
+            End Sub)
+    End Sub
 End Module

@@ -13,24 +13,18 @@ Public Class VihTests
     <Fact>
     Public Sub LauncherOpensTheTxdin402WindowWithItsTable()
         PutVih(Tags.VihParams(0, &H58, 0, 10000), Tags.Table({4000, 0}, {12000, 2000}, {20000, 10000}))
-        Ui.Run(Sub()
-                   Dim f = Ui.Launcher()
-                   Try
-                       Ui.WithModal(Of FormVIH_DIN)(Sub(w)
-                                                        Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
-                                                        Tags.TakeOut()
-                                                        Assert.Equal("READ TXDIN402 OK", f.LabelRDOK.Text)
-                                                        Assert.True(w.RadioButtonVolt.Checked)
-                                                        Assert.True(w.RadioButtonTable.Checked)
-                                                        Assert.Equal("10,000", w.TextBoxstop_vih.Text)
-                                                        Assert.Equal("0..10 V_TAB / F_Low", w.DataGridView1.Rows(0).Cells(1).Value)
-                                                        Assert.Equal(New Integer(,) {{4000, 0}, {12000, 2000}, {20000, 10000}}, RFID.TabLinV)
-                                                    End Sub)
-                   Finally
-                       f.Close()
-                       Tags.TakeOut()
-                   End Try
-               End Sub)
+        Ui.WithLauncher(Sub(f)
+                         Ui.WithModal(Of FormVIH_DIN)(Sub(w)
+                                                          Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
+                                                          Tags.TakeOut()
+                                                          Assert.Equal("READ TXDIN402 OK", f.LabelRDOK.Text)
+                                                          Assert.True(w.RadioButtonVolt.Checked)
+                                                          Assert.True(w.RadioButtonTable.Checked)
+                                                          Assert.Equal("10,000", w.TextBoxstop_vih.Text)
+                                                          Assert.Equal("0..10 V_TAB / F_Low", w.DataGridView1.Rows(0).Cells(1).Value)
+                                                          Assert.Equal(New Integer(,) {{4000, 0}, {12000, 2000}, {20000, 10000}}, RFID.TabLinV)
+                                                      End Sub)
+                         End Sub)
     End Sub
 
     <Fact>
