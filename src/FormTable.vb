@@ -172,6 +172,12 @@ Public Class FormTable
     Private Sub DataGridView1_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         Dim val As String
         Try
+            ' Mono ends the edit of the row typed in while it is still the new-row line, whose
+            ' Value reads Nothing: the check runs once the grid has made it a data row.
+            If DataGridView1.Rows(e.RowIndex).IsNewRow Then
+                BeginInvoke(Sub() If e.RowIndex < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(e.RowIndex).IsNewRow Then DataGridView1_CellValueChanged(sender, e))
+                Exit Sub
+            End If
             val = DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
             ' Dots are turned into commas so that only digits and commas pass the check below. Any
             ' other character, including a minus sign, clears the cell.
@@ -235,9 +241,9 @@ Public Class FormTable
                     DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = String.Empty
                 End If
             End If
-            ' This keeps the 10-point cap after an edit.
+            ' This keeps the 10-point cap after an edit, once the grid has finished the edit.
             If DataGridView1.Rows.Count >= 11 Then
-                DataGridView1.AllowUserToAddRows = False
+                BeginInvoke(Sub() DataGridView1.AllowUserToAddRows = False)
             End If
         Catch ex As Exception
 
@@ -246,10 +252,14 @@ Public Class FormTable
 
     Private Sub DataGridView1_UserAddedRow(ByVal sender As Object, ByVal e As DataGridViewRowEventArgs) Handles DataGridView1.UserAddedRow
         ' Once the added row brings Count to 11, the placeholder is removed so no further row can
-        ' be added.
+        ' be added, after the grid has finished adding the row being typed in.
         If DataGridView1.Rows.Count < 11 Then
         Else
-            DataGridView1.AllowUserToAddRows = False
+            BeginInvoke(Sub()
+                            ' Leaving the new-row line first lets a later Load bring it back.
+                            DataGridView1.CancelEdit()
+                            DataGridView1.AllowUserToAddRows = False
+                        End Sub)
         End If
     End Sub
 

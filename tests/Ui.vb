@@ -49,9 +49,10 @@ Public Module Ui
 
     ''' <summary>
     ''' Waits for a window of type T, opened by start or by the program itself (modally, as the
-    ''' launcher does), runs check on it from inside its own message loop, then closes and disposes it.
+    ''' launcher does), runs check on it from inside its own message loop, then closes it and, unless
+    ''' told to keep it for the program to show again, disposes it.
     ''' </summary>
-    Public Sub WithModal(Of T As Form)(ByVal check As Action(Of T), Optional ByVal start As Action = Nothing)
+    Public Sub WithModal(Of T As Form)(ByVal check As Action(Of T), Optional ByVal start As Action = Nothing, Optional ByVal keep As Boolean = False)
         Dim failure As Exception = Nothing
         Dim shown As T = Nothing
         Dim poll As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -70,7 +71,7 @@ Public Module Ui
         If start IsNot Nothing Then start()
         Dim closed = WaitFor(Function() shown IsNot Nothing AndAlso Not shown.Visible)
         poll.Dispose()
-        If shown IsNot Nothing Then shown.Dispose()
+        If shown IsNot Nothing And Not keep Then shown.Dispose()
         If failure IsNot Nothing Then Throw failure
         Assert.True(closed, GetType(T).Name & " was not shown")
     End Sub

@@ -93,6 +93,35 @@ Public Class VihTests
     End Sub
 
     <Fact>
+    Public Sub TenthPointTypedCapsTheTableAndIsWritten()
+        Dim points = Enumerable.Range(0, 9).Select(Function(i) New Integer() {4000 + 2000 * i, 1000 * i}).ToList()
+        PutVih(Tags.VihParams(0, &H58, 0, 10000), Tags.Table(points.ToArray()))
+        Ui.WithWindow(Of FormVIH_DIN)(Sub(w)
+                                          Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
+                                          w.Button4.PerformClick()
+                                          Ui.WithModal(Of FormTable)(Sub(t)
+                                                                         ' Typed into the new-row line and left as Return leaves it.
+                                                                         Dim grid = t.DataGridView1
+                                                                         grid.CurrentCell = grid.Rows(9).Cells(0)
+                                                                         grid.BeginEdit(True)
+                                                                         grid.EditingControl.Text = "9,000"
+                                                                         grid.EndEdit()
+                                                                         Assert.True(Ui.WaitFor(Function() Not grid.AllowUserToAddRows))
+                                                                         Assert.Equal(10, grid.Rows.Count)
+                                                                         Assert.Equal("9,000", grid.Rows(9).Cells(0).Value)
+                                                                         grid.Rows(9).Cells(1).Value = "20,000"
+                                                                         t.Button2.PerformClick()
+                                                                     End Sub, AddressOf w.ButtonTable.PerformClick, True)
+                                          ' Opened again, the same table shows the ten points and no new-row line.
+                                          Ui.WithModal(Of FormTable)(Sub(t) Assert.Equal(10, t.DataGridView1.Rows.Count), AddressOf w.ButtonTable.PerformClick)
+                                          w.Button3.PerformClick()
+                                          Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "WRITE OK"))
+                                          points.Add({20000, 9000})
+                                          Assert.Equal(Tags.Table(points.ToArray()), Tags.Block(40, 11))
+                                      End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TrendIsChartedInTheInputUnitAndAutoScaleKeepsTheAxis()
         PutVih(LinearMa)
         Ui.WithWindow(Of FormVIH_DIN)(Sub(w)
