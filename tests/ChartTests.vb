@@ -3,9 +3,10 @@ Imports System.Linq
 Public Class ChartTests
     ''' <summary>
     ''' Reads a TX402 tag holding a log from -50,0 to 150,0 °C, runs READING DATA in its window,
-    ''' then opens the chart twice through the chart button; returns the Y values and axis each time.
+    ''' then opens the chart twice through the chart button; returns the Y values and axis each time,
+    ''' after running check on the chart the first time.
     ''' </summary>
-    Private Shared Function DownloadAndChart(ByVal celsius As Boolean) As List(Of Double())
+    Private Shared Function DownloadAndChart(ByVal celsius As Boolean, Optional ByVal check As Action(Of FormGrafici) = Nothing) As List(Of Double())
         Dim seen As New List(Of Double())
         Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3A, 102)}, {32, Tags.Tx402Params(0, &H58, -500, 1500, 60)}, {768, Tags.TrendLog(215, 230, -12)}})
         RFID.celsius = celsius
@@ -20,6 +21,7 @@ Public Class ChartTests
                                                  Dim area = c.Chart1.ChartAreas(0)
                                                  Dim values = c.Chart1.Series(0).Points.Select(Function(p) p.YValues(0))
                                                  seen.Add(values.Concat({area.AxisY.Minimum, area.AxisY.Maximum}).ToArray())
+                                                 If i = 1 And check IsNot Nothing Then check(c)
                                              End Sub, AddressOf w.ButtonGraf.PerformClick)
             Next
         Finally
@@ -49,6 +51,32 @@ Public Class ChartTests
                            Assert.Equal(expected(i), chart(i), 6)
                        Next
                    Next
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' PRINT PREVIEW and PRINT, in either order, on the README's PDF printer: each preview draws the
+    ''' whole page of the chart and prints nothing, each print gives one page.
+    ''' </summary>
+    <Fact>
+    Public Sub PreviewAndPrintInEitherOrderGiveTheWholeChart()
+        Dim folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        IO.Directory.CreateDirectory(folder)
+        Dim before = IO.Directory.GetFiles(folder).Length
+        Dim printed = Function() IO.Directory.GetFiles(folder).Length - before
+        Ui.Run(Sub()
+                   DownloadAndChart(True, Sub(c)
+                                              Dim fits As New List(Of Boolean)
+                                              AddHandler c.Chart1.Printing.PrintDocument.PrintPage, Sub(sender, e) fits.Add(e.Graphics.VisibleClipBounds.Contains(e.MarginBounds))
+                                              For Each expected In {1, 2}
+                                                  fits.Clear()
+                                                  Ui.WithModal(Of PrintPreviewDialog)(Sub(d) Assert.True(Ui.WaitFor(Function() fits.Count > 0)), Sub() Ui.AnswerMessageBoxes(AddressOf c.Button2.PerformClick, True))
+                                                  Assert.Equal({True}, fits)
+                                                  Assert.Equal({"Page Setup", "Print"}, Ui.AnswerMessageBoxes(AddressOf c.Button1.PerformClick, True))
+                                                  Assert.True(Ui.WaitFor(Function() printed() = expected, 30))
+                                              Next
+                                              Assert.False(Ui.WaitFor(Function() printed() > 2, 3))
+                                          End Sub)
                End Sub)
     End Sub
 End Class

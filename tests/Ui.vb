@@ -91,16 +91,19 @@ Public Module Ui
     End Sub
 
     ''' <summary>
-    ''' Runs action, closing every message box that it opens as a user would; returns their captions.
+    ''' Runs action, closing every message box that it opens as a user would, or with accept pressing
+    ''' the OK of each dialog that has one; returns their captions.
     ''' </summary>
-    Public Function AnswerMessageBoxes(ByVal action As Action) As List(Of String)
+    Public Function AnswerMessageBoxes(ByVal action As Action, Optional ByVal accept As Boolean = False) As List(Of String)
         Dim captions As New List(Of String)
         Dim before = Application.OpenForms.Cast(Of Form)().ToList()
         Dim poll As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler poll.Tick, Sub()
                                   For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible And Not before.Contains(x)).ToList()
+                                      If accept And box.AcceptButton Is Nothing Then Continue For
                                       captions.Add(box.Text)
-                                      box.Close()
+                                      before.Add(box)
+                                      If accept Then box.AcceptButton.PerformClick() Else box.Close()
                                   Next
                               End Sub
         poll.Start()

@@ -152,14 +152,39 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public ReadOnly Property Points As New DataPointCollection
     End Class
 
-    ''' <summary>Prints the chart as it is drawn on screen, scaled to the page's margins.</summary>
+    ''' <summary>
+    ''' Prints the chart as it is drawn on screen, scaled to the page's margins. Mono's printer output
+    ''' places DrawString text on another scale than lines, so the page gets the chart as a picture.
+    ''' </summary>
     Public Class PrintingManager
         Private ReadOnly chart As Chart
+        Private previewing As Boolean
         Public ReadOnly Property PrintDocument As New PrintDocument
 
         Friend Sub New(ByVal owner As Chart)
             chart = owner
-            AddHandler PrintDocument.PrintPage, Sub(sender, e) chart.Draw(e.Graphics, e.MarginBounds)
+            AddHandler PrintDocument.QueryPageSettings, AddressOf TurnPreviewPage
+            AddHandler PrintDocument.PrintPage, AddressOf PrintChart
+        End Sub
+
+        Private Sub PrintChart(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+            Using picture As New Bitmap(e.MarginBounds.Width, e.MarginBounds.Height)
+                Using g = Graphics.FromImage(picture)
+                    chart.Draw(g, New Rectangle(Point.Empty, picture.Size))
+                End Using
+                e.Graphics.DrawImage(picture, e.MarginBounds)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Mono's preview draws each page on the paper's portrait size whatever the orientation, so
+        ''' a landscape page is previewed as a portrait paper of the turned size.
+        ''' </summary>
+        Private Sub TurnPreviewPage(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs)
+            If Not previewing OrElse Not e.PageSettings.Landscape Then Return
+            Dim paper = e.PageSettings.PaperSize
+            e.PageSettings.PaperSize = New PaperSize(paper.PaperName, paper.Height, paper.Width)
+            e.PageSettings.Landscape = False
         End Sub
 
         Public Sub PageSetup()
@@ -174,13 +199,18 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                     If d.ShowDialog(chart) <> DialogResult.OK Then Return
                 End Using
             End If
+            ' Mono's preview leaves its own controller on the document: a plain one prints to the
+            ' printer, and the next preview puts its own in its place.
+            PrintDocument.PrintController = New StandardPrintController()
             PrintDocument.Print()
         End Sub
 
         Public Sub PrintPreview()
+            previewing = True
             Using d As New PrintPreviewDialog With {.Document = PrintDocument}
                 d.ShowDialog(chart)
             End Using
+            previewing = False
         End Sub
     End Class
 
