@@ -62,8 +62,9 @@ Public Class ChartTests
     Public Sub PreviewAndPrintInEitherOrderGiveTheWholeChart()
         Dim folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         IO.Directory.CreateDirectory(folder)
-        Dim before = IO.Directory.GetFiles(folder).Length
-        Dim printed = Function() IO.Directory.GetFiles(folder).Length - before
+        ' Counted by time: a scheduler started anew numbers its jobs, and so the files, from 1 again.
+        Dim start = DateTime.Now.AddSeconds(-1)
+        Dim printed = Function() IO.Directory.GetFiles(folder).Count(Function(f) IO.File.GetLastWriteTime(f) > start)
         Ui.Run(Sub()
                    DownloadAndChart(True, Sub(c)
                                               Dim fits As New List(Of Boolean)
