@@ -288,8 +288,8 @@ Public Class FormPTC
 
             Do While Conta <= 496
 
-                ' A failed group read leaves Blk and Conta unchanged, so the same group is read
-                ' again. The whole download runs inside this one tick.
+                ' A group read that fails after its retries ends the download. The whole download
+                ' runs inside this one tick.
                 If RFID.ReadMultiBlock(Blk, 4, Block, Me.StatusLabel, Me.StatusLabel, 10) = 0 Then
 
                     ' The first two bytes of the log header decide the mode. 00 00 means a linear
@@ -350,6 +350,16 @@ Public Class FormPTC
                     Conta = Conta + 1
                     Blk = Blk + 4
 
+                Else
+                    ' No answer after the retries (the tag left the field): the download is dropped
+                    ' and read mode resumes.
+                    Me.ProgressBarData.Visible = False
+                    Me.ButtonGraf.Enabled = False
+                    Me.ButtonReadData.Visible = False
+                    Me.LabelNREAD.Visible = False
+                    Me.PosEndPoint = 0
+                    Me.RFIDMode = 0
+                    Exit Sub
                 End If
 
             Loop
@@ -379,17 +389,16 @@ Public Class FormPTC
                 ' The log is a ring. The first marker at index P splits it into older samples
                 ' after P and newer samples before it. This copy puts the older part first:
                 ' indices P+1 to 3965, which is 3965−P values, since the last sample read lands at
-                ' 3965. The newer part goes after it: indices 0 to P−3, which is P−2 values. The
-                ' two samples just before the marker are not copied. Example: P = 100 gives 3865 +
-                ' 98 = 3963 samples, hence the ReDim to 3962.
+                ' 3965. The newer part goes after it: indices 0 to P−1, which is P values. Example:
+                ' P = 100 gives 3865 + 100 = 3965 samples, hence the ReDim to 3964.
                 Dim LogTemp2(3967) As Double
                 Dim offset As Integer = RFID.LogTemp.Length - Me.PosEndPoint - 3
 
                 Array.Copy(RFID.LogTemp, PosEndPoint + 1, LogTemp2, 0, offset)
-                Array.Copy(RFID.LogTemp, 0, LogTemp2, offset, Me.PosEndPoint - 2)
+                Array.Copy(RFID.LogTemp, 0, LogTemp2, offset, Me.PosEndPoint)
 
                 Array.Copy(LogTemp2, RFID.LogTemp, RFID.LogTemp.Length)
-                ReDim Preserve RFID.LogTemp(3962)
+                ReDim Preserve RFID.LogTemp(3964)
 
                 Me.PosEndPoint = 0
 

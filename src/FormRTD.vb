@@ -281,9 +281,8 @@ Public Class FormRTD
             ' 319 reads from block 768, in steps of four, cover blocks 768 to 2043.
             While (act <= 319)
 
-                ' Each pass reads four blocks: 16 bytes, eight samples. A failed read leaves act
-                ' and Nblock unchanged, so the same blocks are asked for again with no limit on
-                ' retries.
+                ' Each pass reads four blocks: 16 bytes, eight samples. A read that fails after
+                ' its retries ends the download.
                 If RFID.ReadMultiBlock(Nblock, 4, BuffRFID_RD, StatusLabel, StatusLabel, 10) = 0 Then
                     ' The first read starts with the log header. Bytes 0-1 are the wrap flag and
                     ' bytes 2-3 are not taken as a sample, so this pass yields six samples and
@@ -349,6 +348,16 @@ Public Class FormRTD
 
                     act = act + 1
                     Nblock = Nblock + 4
+                Else
+                    ' No answer after the retries (the tag left the field): the download is dropped
+                    ' and read mode resumes.
+                    ProgressBarData.Visible = False
+                    ButtonGraf.Enabled = False
+                    ButtonReadData.Visible = False
+                    LabelNREAD.Visible = False
+                    PosEndPoint = 0
+                    RFIDMode = 0
+                    Exit Sub
                 End If
 
             End While
@@ -373,17 +382,17 @@ Public Class FormRTD
 
                 ' Puts a wrapped log in oldest-first order. Take PosEndPoint = 100 with 2552
                 ' slots: Riemp = 2552 - 100 - 3 = 2449. Indices 101..2549 move to 0..2448, then
-                ' indices 0..97 follow at 2449..2546, giving 2547 samples. Slots 98..100 and
-                ' 2550..2551 are not carried over.
+                ' indices 0..99 follow at 2449..2548, giving 2549 samples. The marker slot 100
+                ' and 2550..2551 are not carried over.
                 Dim Riemp As Integer = RFID.LogTemp.Length - PosEndPoint - 3
 
                 Array.Copy(RFID.LogTemp, PosEndPoint + 1, ReBuf, 0, Riemp)
-                Array.Copy(RFID.LogTemp, 0, ReBuf, Riemp, PosEndPoint - 2)
+                Array.Copy(RFID.LogTemp, 0, ReBuf, Riemp, PosEndPoint)
                 Array.Copy(ReBuf, RFID.LogTemp, RFID.LogTemp.Length)
-                ' 2546 matches the 2547 samples placed by the two copies above, for any
+                ' 2548 matches the 2549 samples placed by the two copies above, for any
                 ' PosEndPoint. If the offsets in Riemp or in the second copy change, this bound
                 ' must change with them.
-                ReDim Preserve RFID.LogTemp(2546)
+                ReDim Preserve RFID.LogTemp(2548)
 
                 ' EndPoint records a marker only while PosEndPoint is zero, so a value left over
                 ' here would misplace the next download.

@@ -294,9 +294,9 @@ Public Class FormTCRT_DIN
             ReDim RFID.LogTemp(2551)
 
 
-            ' n and nblocchi advance only after a successful read, so a failed read repeats the
-            ' same chunk. The loop runs inside one tick on the UI thread, which is why the labels
-            ' are refreshed by hand.
+            ' n and nblocchi advance only after a successful read; a read that fails after its
+            ' retries ends the download. The loop runs inside one tick on the UI thread, which is
+            ' why the labels are refreshed by hand.
             While nblocchi <= 319
 
                 If (RFID.ReadMultiBlock(n, 4, ByteData, StatusLabel, StatusLabel, 10) = 0) Then
@@ -347,6 +347,16 @@ Public Class FormTCRT_DIN
 
                     nblocchi += 1
                     n += 4
+                Else
+                    ' No answer after the retries (the tag left the field): the download is dropped
+                    ' and read mode resumes.
+                    ProgressBarData.Visible = False
+                    ButtonGraf.Enabled = False
+                    ButtonReadData.Visible = False
+                    LabelNREAD.Visible = False
+                    PosEndPoint = 0
+                    RFIDMode = 0
+                    Exit Sub
                 End If
             End While
 
@@ -370,14 +380,14 @@ Public Class FormTCRT_DIN
                 Dim TEMP(0 To 2551) As Double
                 ' When the log has wrapped, the oldest sample follows the end marker, so the
                 ' buffer is rotated to put it first. Example with Length 2552 and the marker at
-                ' 100: NGiro = 2449 samples are taken from index 101, then 98 samples from index
-                ' 0, giving 2547. The total is always Length - 5 = 2547, which matches the ReDim
+                ' 100: NGiro = 2449 samples are taken from index 101, then 100 samples from index
+                ' 0, giving 2549. The total is always Length - 3 = 2549, which matches the ReDim
                 ' below.
                 Dim NGiro As Integer = RFID.LogTemp.Length - PosEndPoint - 3
                 Array.Copy(RFID.LogTemp, PosEndPoint + 1, TEMP, 0, NGiro)
-                Array.Copy(RFID.LogTemp, 0, TEMP, NGiro, PosEndPoint - 2)
+                Array.Copy(RFID.LogTemp, 0, TEMP, NGiro, PosEndPoint)
                 Array.Copy(TEMP, RFID.LogTemp, RFID.LogTemp.Length)
-                ReDim Preserve RFID.LogTemp(0 To 2546)
+                ReDim Preserve RFID.LogTemp(0 To 2548)
                 PosEndPoint = 0
             End If
 

@@ -1,8 +1,8 @@
 Public Class Tx401Tests
     Private Shared ReadOnly Params As Byte() = Tags.Tx402Params(1, &H58, -300, 1500, 30)
 
-    Private Shared Sub PutTx401(ByVal header() As Byte, ByVal params() As Byte)
-        Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, header}, {32, params}, {768, Tags.TrendLog(215, 230, -12)}})
+    Private Shared Sub PutTx401(ByVal header() As Byte, ByVal params() As Byte, Optional ByVal log() As Byte = Nothing)
+        Tags.Put(0, New Dictionary(Of Integer, Byte()) From {{0, header}, {32, params}, {768, If(log, Tags.TrendLog(215, 230, -12))}})
     End Sub
 
     <Fact>
@@ -67,10 +67,18 @@ Public Class Tx401Tests
         PutTx401(Tags.Header(&H39, 102), Params)
         Ui.WithWindow(Of FormRTD)(Sub(w)
                                       Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
+                                      Ui.DownloadWithTagOut(w)
                                       w.ButtonReadData.PerformClick()
                                       Assert.True(Ui.WaitFor(Function() w.ProgressBarData.Value = w.ProgressBarData.Maximum))
                                       Assert.Equal(New Double() {21.5, 23.0, -1.2}, RFID.LogTemp)
                                       Ui.WithModal(Of FormGrafici)(Sub(c) Assert.Equal(3, c.Chart1.Series(0).Points.Count), AddressOf w.ButtonGraf.PerformClick)
+                                      ' Wrapped with the end marker at sample 1: sample 0, the newest, comes last.
+                                      PutTx401(Tags.Header(&H39, 102), Params, Tags.WrappedLog(2550, 1))
+                                      w.Button2.PerformClick()
+                                      Assert.True(Ui.WaitFor(Function() w.ButtonReadData.Visible))
+                                      w.ButtonReadData.PerformClick()
+                                      Assert.True(Ui.WaitFor(Function() w.ProgressBarData.Value = w.ProgressBarData.Maximum))
+                                      Assert.Equal({0.2, 254.9, 0.0}, {RFID.LogTemp(0), RFID.LogTemp(2547), RFID.LogTemp(2548)})
                                   End Sub)
     End Sub
 End Class

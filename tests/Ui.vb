@@ -115,6 +115,25 @@ Public Module Ui
         Return captions
     End Function
 
+    ''' <summary>
+    ''' Starts the window's trend download with the tag out of the field, which must drop the
+    ''' download at once (a window that waits for the tag gets it back after five seconds), then
+    ''' puts the tag back and waits for the window to offer the download again.
+    ''' </summary>
+    Public Sub DownloadWithTagOut(ByVal w As Form)
+        Dim kept = IO.File.ReadAllBytes(Tags.FieldPath)
+        Dim bar = w.Controls.Find("ProgressBarData", True).Single()
+        Dim button As Button = w.Controls.Find("ButtonReadData", True).Single()
+        Assert.True(WaitFor(Function() button.Visible))
+        Tags.TakeOut()
+        Using back As New System.Threading.Timer(Sub(s) IO.File.WriteAllBytes(Tags.FieldPath, kept), Nothing, 5000, Timeout.Infinite)
+            button.PerformClick()
+            Assert.True(WaitFor(Function() Not bar.Visible, 3), "the download was not dropped")
+        End Using
+        IO.File.WriteAllBytes(Tags.FieldPath, kept)
+        Assert.True(WaitFor(Function() button.Visible))
+    End Sub
+
     ''' <summary>A new launcher, shown, set to °C as the other tests expect.</summary>
     Public Function Launcher() As FormRUN
         Dim f As New FormRUN()

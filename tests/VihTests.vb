@@ -4,8 +4,8 @@ Public Class VihTests
     ' Input 0..20 mA, linear, 21 mA error, trend on, from 4,000 to 20,000 mA.
     Private Shared ReadOnly LinearMa As Byte() = Tags.VihParams(1, &H48, 4000, 20000)
 
-    Private Shared Sub PutVih(ByVal params() As Byte, Optional ByVal table() As Byte = Nothing)
-        Dim blocks As New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3D, 102, 20)}, {32, params}, {768, Tags.TrendLog(4000, 12500, 20000)}}
+    Private Shared Sub PutVih(ByVal params() As Byte, Optional ByVal table() As Byte = Nothing, Optional ByVal log() As Byte = Nothing)
+        Dim blocks As New Dictionary(Of Integer, Byte()) From {{0, Tags.Header(&H3D, 102, 20)}, {32, params}, {768, If(log, Tags.TrendLog(4000, 12500, 20000))}}
         If table IsNot Nothing Then blocks.Add(40, table)
         Tags.Put(1, blocks)
     End Sub
@@ -126,6 +126,7 @@ Public Class VihTests
         PutVih(LinearMa)
         Ui.WithWindow(Of FormVIH_DIN)(Sub(w)
                                           Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
+                                          Ui.DownloadWithTagOut(w)
                                           w.ButtonReadData.PerformClick()
                                           Assert.True(Ui.WaitFor(Function() w.ProgressBarData.Value = w.ProgressBarData.Maximum))
                                           Assert.Equal(New Double() {4.0, 12.5, 20.0}, RFID.LogTemp)
@@ -136,6 +137,13 @@ Public Class VihTests
                                                                               Assert.Equal(20.0, axis.Maximum)
                                                                               Assert.True(axis.ScaleBreakStyle.Enabled)
                                                                           End Sub, AddressOf w.ButtonGraf.PerformClick)
+                                          ' Wrapped with the end marker at sample 1: sample 0, the newest, comes last.
+                                          PutVih(LinearMa, log:=Tags.WrappedLog(2550, 1))
+                                          w.Button2.PerformClick()
+                                          Assert.True(Ui.WaitFor(Function() w.ButtonReadData.Visible))
+                                          w.ButtonReadData.PerformClick()
+                                          Assert.True(Ui.WaitFor(Function() w.ProgressBarData.Value = w.ProgressBarData.Maximum))
+                                          Assert.Equal({0.002, 2.549, 0.0}, {RFID.LogTemp(0), RFID.LogTemp(2547), RFID.LogTemp(2548)})
                                       End Sub)
     End Sub
 End Class

@@ -156,16 +156,19 @@ Public Class WindowTests
                                                 C(w, "ButtonReadData").PerformClick()
                                                 Assert.True(Ui.WaitFor(Function() bar.Value = bar.Maximum))
                                             End Sub
+                             Ui.DownloadWithTagOut(w)
                              download()
                              Assert.Equal(New Double() {21.5, 23.0, -1.2}, RFID.LogTemp)
-                             ' Wrapped at sample 100: the oldest samples follow the end marker.
-                             PutHead(window, Params(window, -500, 1500), log:=Tags.WrappedLog(capacity, 100))
-                             C(w, "Button2").PerformClick()
-                             download()
-                             Assert.Equal(capacity - 3, RFID.LogTemp.Length)
-                             Assert.Equal(10.1, RFID.LogTemp(0))
-                             Assert.Equal((capacity - 1) / 10, RFID.LogTemp(capacity - 102))
-                             Assert.Equal(9.7, RFID.LogTemp.Last())
+                             ' Wrapped at sample 100: the oldest samples follow the end marker, the newest precede it.
+                             For Each marker In {100, 1}
+                                 PutHead(window, Params(window, -500, 1500), log:=Tags.WrappedLog(capacity, marker))
+                                 C(w, "Button2").PerformClick()
+                                 download()
+                                 Assert.Equal(capacity - 1, RFID.LogTemp.Length)
+                                 Assert.Equal((marker + 1) / 10, RFID.LogTemp(0))
+                                 Assert.Equal((capacity - 1) / 10, RFID.LogTemp(capacity - marker - 2))
+                                 Assert.Equal((marker - 1) / 10, RFID.LogTemp.Last())
+                             Next
                          End Sub)
     End Sub
 
