@@ -1374,6 +1374,18 @@ Public Class FormPTC
 
     End Sub
 
+    ''' <summary>
+    ''' A log interval outside 0 to 65535 seconds, or unparsable, resets to 1.
+    ''' </summary>
+    Private Sub TextBoxtimelog_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxtimelog.LostFocus
+        If RFIDMode <> 1 Then Exit Sub
+        Try
+            Me.TextBoxtimelog.Text = CUShort(Me.TextBoxtimelog.Text)
+        Catch ex As Exception
+            Me.TextBoxtimelog.Text = "1"
+        End Try
+    End Sub
+
     '_____Abilita / Disabilita modo DEBUG___________________________________________________________________________________________
 
     Private Sub PictureBox2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.DoubleClick

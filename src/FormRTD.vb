@@ -716,6 +716,9 @@ Public Class FormRTD
         RadioButtonNoneErr.AutoCheck = True
         RadioButtonlogd.AutoCheck = True
         RadioButtonloge.AutoCheck = True
+        RadioButtonFilNone.AutoCheck = True
+        RadioButtonFiltLow.AutoCheck = True
+        RadioButtonFiltHig.AutoCheck = True
 
         GroupBoxRTD.Enabled = True
         GroupBoxComp.Enabled = True
@@ -789,6 +792,9 @@ Public Class FormRTD
         RadioButton21err.AutoCheck = False
         RadioButtonlogd.AutoCheck = False
         RadioButtonloge.AutoCheck = False
+        RadioButtonFilNone.AutoCheck = False
+        RadioButtonFiltLow.AutoCheck = False
+        RadioButtonFiltHig.AutoCheck = False
 
     End Sub
 
@@ -1265,6 +1271,18 @@ Public Class FormRTD
             TextBoxq_temp.Text = "0,0"
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' A log interval outside 0 to 65535 seconds, or unparsable, resets to 1.
+    ''' </summary>
+    Private Sub TextBoxtimelog_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxtimelog.LostFocus
+        If Not RFIDMode = 1 Then Exit Sub
+        Try
+            TextBoxtimelog.Text = CUShort(TextBoxtimelog.Text)
+        Catch ex As Exception
+            TextBoxtimelog.Text = "1"
+        End Try
     End Sub
 
     Private Sub RadioButtonPT100_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonPT100.CheckedChanged

@@ -787,6 +787,9 @@ Public Class FormRTDTCH
         RadioButtonNoneErr.AutoCheck = True
         RadioButtonlogd.AutoCheck = True
         RadioButtonloge.AutoCheck = True
+        RadioButtonFilNone.AutoCheck = True
+        RadioButtonFiltLow.AutoCheck = True
+        RadioButtonFiltHig.AutoCheck = True
 
         ' Types 3 and up are TC inputs. Types 0 and 1 are RTD. Type 2 takes the RTD branch and
         ' gets PT100 checked by the test below.
@@ -920,6 +923,9 @@ Public Class FormRTDTCH
         RadioButton21err.AutoCheck = False
         RadioButtonlogd.AutoCheck = False
         RadioButtonloge.AutoCheck = False
+        RadioButtonFilNone.AutoCheck = False
+        RadioButtonFiltLow.AutoCheck = False
+        RadioButtonFiltHig.AutoCheck = False
 
     End Sub
 
@@ -1477,6 +1483,18 @@ Public Class FormRTDTCH
             TextBoxq_temp.Text = "0,0"
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' A log interval outside 0 to 65535 seconds, or unparsable, resets to 1.
+    ''' </summary>
+    Private Sub TextBoxtimelog_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxtimelog.LostFocus
+        If Not RFIDMode = 1 Then Exit Sub
+        Try
+            TextBoxtimelog.Text = CUShort(TextBoxtimelog.Text)
+        Catch ex As Exception
+            TextBoxtimelog.Text = "1"
+        End Try
     End Sub
 
     Private Sub PictureBox2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -803,7 +803,8 @@ Public Class FormTCRT_DIN
 
         Par.q_temp = TextBoxq_temp.Text * 10
 
-        ' CUShort throws on an empty, negative or over-65535 value.
+        ' CUShort throws on an empty, negative or over-65535 value, which leaving the box in edit
+        ' mode resets to 1.
         Par.timelog = CUShort(TextBoxtimelog.Text)
 
 
@@ -844,6 +845,9 @@ Public Class FormTCRT_DIN
         RadioButtonNoneErr.AutoCheck = True
         RadioButtonlogd.AutoCheck = True
         RadioButtonloge.AutoCheck = True
+        RadioButtonFilNone.AutoCheck = True
+        RadioButtonFiltLow.AutoCheck = True
+        RadioButtonFiltHig.AutoCheck = True
 
         ' Codes 3 and up are thermocouple or mV inputs, which have no RTD wiring option.
         If Par.conf_rtd >= 3 Then
@@ -976,6 +980,9 @@ Public Class FormTCRT_DIN
         RadioButton21err.AutoCheck = False
         RadioButtonlogd.AutoCheck = False
         RadioButtonloge.AutoCheck = False
+        RadioButtonFilNone.AutoCheck = False
+        RadioButtonFiltLow.AutoCheck = False
+        RadioButtonFiltHig.AutoCheck = False
 
     End Sub
 
@@ -1571,6 +1578,18 @@ Public Class FormTCRT_DIN
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' A log interval outside 0 to 65535 seconds, or unparsable, resets to 1.
+    ''' </summary>
+    Private Sub TextBoxtimelog_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxtimelog.LostFocus
+        If Not RFIDMode = 1 Then Exit Sub
+        Try
+            TextBoxtimelog.Text = CUShort(TextBoxtimelog.Text)
+        Catch ex As Exception
+            TextBoxtimelog.Text = "1"
+        End Try
     End Sub
 
     ''' <summary>

@@ -653,7 +653,8 @@ Public Class FormVIH_DIN
 
         Par.q_temp = CDbl(TextBoxq_temp.Text) * Scala(Par.conf_rtd)
 
-        ' CUShort throws on an empty, negative or over-65535 value.
+        ' CUShort throws on an empty, negative or over-65535 value, which leaving the box in edit
+        ' mode resets to 1.
         Par.timelog = CUShort(TextBoxtimelog.Text)
 
     End Sub
@@ -682,6 +683,9 @@ Public Class FormVIH_DIN
         RadioButtonNoneErr.AutoCheck = True
         RadioButtonlogd.AutoCheck = True
         RadioButtonloge.AutoCheck = True
+        RadioButtonFilNone.AutoCheck = True
+        RadioButtonFiltLow.AutoCheck = True
+        RadioButtonFiltHig.AutoCheck = True
 
         If Par.conf_rtd = 0 Then RadioButtonVolt.Checked = True
         If Par.conf_rtd = 1 Then RadioButtonmA.Checked = True
@@ -738,6 +742,9 @@ Public Class FormVIH_DIN
         RadioButton21err.AutoCheck = False
         RadioButtonlogd.AutoCheck = False
         RadioButtonloge.AutoCheck = False
+        RadioButtonFilNone.AutoCheck = False
+        RadioButtonFiltLow.AutoCheck = False
+        RadioButtonFiltHig.AutoCheck = False
 
     End Sub
 
@@ -1165,6 +1172,18 @@ Public Class FormVIH_DIN
             If CDbl(TextBoxq_temp.Text) > 25 Then TextBoxq_temp.Text = "0,0"
         Catch ex As Exception
             TextBoxq_temp.Text = "0,0"
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A log interval outside 0 to 65535 seconds, or unparsable, resets to 1.
+    ''' </summary>
+    Private Sub TextBoxtimelog_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxtimelog.LostFocus
+        If Not RFIDMode = 1 Then Exit Sub
+        Try
+            TextBoxtimelog.Text = CUShort(TextBoxtimelog.Text)
+        Catch ex As Exception
+            TextBoxtimelog.Text = "1"
         End Try
     End Sub
 

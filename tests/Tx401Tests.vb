@@ -30,6 +30,9 @@ Public Class Tx401Tests
         Ui.WithWindow(Of FormRTD)(Sub(w)
                                       Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
                                       w.Button4.PerformClick()
+                                      w.TextBoxtimelog.Focus()
+                                      w.TextBoxtimelog.Text = ""
+                                      w.TextBoxstart_t.Focus()
                                       w.TextBoxstart_t.Text = "-100,5"
                                       ' Above the PT100 limit of 800 °C: writing brings it to the limit.
                                       w.TextBoxstop_t.Text = "950,0"
@@ -40,7 +43,14 @@ Public Class Tx401Tests
                                       Assert.Equal(&H58 Or 1 << 1, CInt(p(1)))
                                       Assert.Equal(65536 - 1005, Tags.Word(p, 6))
                                       Assert.Equal(8000, Tags.Word(p, 8))
+                                      Assert.Equal(1, Tags.Word(p, 14))
                                       Assert.Equal(CInt(RFID.CalcolaCheckCRC16(p, 18)), Tags.Word(p, 18))
+                                      ' Back in read mode, the high filter just written, then a tag with the low one alone.
+                                      w.Button2.PerformClick()
+                                      Assert.True(Ui.WaitFor(Function() w.RadioButtonFiltHig.Checked))
+                                      PutTx401(Tags.Header(&H39, 102), Tags.Tx402Params(0, &H58, -300, 1500, 30))
+                                      Assert.True(Ui.WaitFor(Function() w.RadioButtonFiltLow.Checked))
+                                      Assert.False(w.RadioButtonFiltHig.Checked)
                                   End Sub)
     End Sub
 

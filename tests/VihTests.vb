@@ -36,6 +36,9 @@ Public Class VihTests
                                           w.Button4.PerformClick()
                                           w.RadioButtonVolt.PerformClick()
                                           w.RadioButtonTable.PerformClick()
+                                          w.TextBoxtimelog.Focus()
+                                          w.TextBoxtimelog.Text = "70000"
+                                          w.TextBoxstart_vih.Focus()
                                           w.TextBoxstart_vih.Text = "1,000"
                                           ' Above the 10 V limit: writing brings it to the limit.
                                           w.TextBoxstop_vih.Text = "12,000"
@@ -51,12 +54,18 @@ Public Class VihTests
                                           Assert.Equal(1, (p(1) >> 4) And 3)
                                           Assert.Equal(1000, Tags.Word(p, 6))
                                           Assert.Equal(10000, Tags.Word(p, 8))
+                                          Assert.Equal(1, Tags.Word(p, 14))
                                           Assert.Equal(Tags.Table({4000, 0}, {12000, 2000}, {20000, 10000}), Tags.Block(40, 11))
                                           ' Read back by the window itself.
                                           RFID.TabLinV = {{4000, 0}, {20000, 10000}}
                                           w.Button2.PerformClick()
                                           Assert.True(Ui.WaitFor(Function() w.LabelRDOK.Text = "READ OK"))
                                           Assert.Equal(3, RFID.TabLinV.GetLength(0))
+                                          ' Then a tag with the high filter alone, after the low one just written.
+                                          Assert.True(w.RadioButtonFiltLow.Checked)
+                                          PutVih(Tags.VihParams(1, &H4A, 4000, 20000))
+                                          Assert.True(Ui.WaitFor(Function() w.RadioButtonFiltHig.Checked))
+                                          Assert.False(w.RadioButtonFiltLow.Checked)
                                       End Sub)
     End Sub
 

@@ -109,12 +109,12 @@ Public Class WindowTests
                              C(w, "Button4").PerformClick()
                              Dim entries = {({"TextBoxstart_i", "3,5", "4,000"}), ({"TextBoxstop_i", "21", "20,000"}),
                                             ({"TextBoxstart_t", "-300", "-200"}), ({"TextBoxstop_t", "100.5", "100,5"}),
-                                            ({"TextBoxm_temp", "1,3", "1,0000"}), ({"TextBoxq_temp", "-26", "0,0"})}
+                                            ({"TextBoxm_temp", "1,3", "1,0000"}), ({"TextBoxq_temp", "-26", "0,0"}), ({"TextBoxtimelog", "", "1"})}
                              For Each entry In entries
                                  Dim box As Control = C(w, entry(0))
                                  box.Focus()
                                  C(w, entry(0)).Text = entry(1)
-                                 C(w, "TextBoxtimelog").Focus()
+                                 C(w, If(entry(0) = "TextBoxtimelog", "TextBoxstart_i", "TextBoxtimelog")).Focus()
                                  Application.DoEvents()
                                  Assert.Equal(entry(0) & " " & CDbl(entry(2)), entry(0) & " " & CDbl(C(w, entry(0)).Text))
                              Next
@@ -140,6 +140,14 @@ Public Class WindowTests
                              Assert.True(Ui.WaitFor(Function() grid.Rows.Count = 2 AndAlso grid.Rows(0).Cells(0).Value = OtherUid))
                              Assert.Equal("WRITE OK", grid.Rows(0).Cells(8).Value)
                              Assert.Equal(written, Tags.Block(32, 6))
+                             If IsPtc(window) Then Return
+                             ' Back in read mode, a tag with the high filter, then one with the low: each shows its own alone.
+                             C(w, "Button2").PerformClick()
+                             PutHead(window, Tags.Tx402Params(0, &H6A, 0, 1000, 30))
+                             Assert.True(Ui.WaitFor(Function() C(w, "RadioButtonFiltHig").Checked))
+                             PutHead(window, Tags.Tx402Params(0, &H68, 0, 1000, 30), OtherUid)
+                             Assert.True(Ui.WaitFor(Function() C(w, "RadioButtonFiltLow").Checked))
+                             Assert.False(C(w, "RadioButtonFiltHig").Checked)
                          End Sub)
     End Sub
 
