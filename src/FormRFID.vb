@@ -78,7 +78,8 @@ Public Class FormRFID
 
 
         ' This runs every 500 ms while the timer is on. Text in either box that is not a number
-        ' makes CInt throw.
+        ' skips the read until the box holds one.
+        If Not (IsNumeric(Me.TextAdrBlock.Text) And IsNumeric(Me.TexNBlock.Text)) Then Exit Sub
         ret = RFID.ReadMultiBlock(CInt(Me.TextAdrBlock.Text), CInt(Me.TexNBlock.Text), Me.ConfPT100RFID, StatusLabel_TagResponse, LabelDataTag, 10)
         If (ret = 0) Then
             NumByte = CalcolaCheckCRC16(ConfPT100RFID, 20)

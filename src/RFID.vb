@@ -252,8 +252,8 @@ Public Module RFID
         Dim valore As String = ""
         Dim NBS, BS, BM As String
         ' The address is sent low byte first: Block 300 gives BS "2C" and BM "01", and NBlock 4
-        ' gives NBS "03".
-        NBS = (NBlock - 1).ToString.PadLeft(2, "0")
+        ' gives NBS "03" (in hex too: NBlock 11 gives "0A").
+        NBS = Format(NBlock - 1, "X").PadLeft(2, "0")
         BS = Format(Block Mod 256, "X").PadLeft(2, "0")
         BM = Format(Block \ 256, "X").PadLeft(2, "0")
 
@@ -327,7 +327,7 @@ Public Module RFID
         Dim stringa As String = ""
         Dim valore As String = ""
         Dim NBS, BS, BM As String
-        NBS = (NBlock - 1).ToString.PadLeft(2, "0")
+        NBS = Format(NBlock - 1, "X").PadLeft(2, "0")
         BS = Format(Block Mod 256, "X").PadLeft(2, "0")
         BM = Format(Block \ 256, "X").PadLeft(2, "0")
 

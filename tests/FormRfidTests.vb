@@ -21,6 +21,11 @@ Public Class FormRfidTests
                                        f.Button5.PerformClick()
                                        Assert.True(Ui.WaitFor(Function() f.Labelchck.Text = Tags.Word(params, 20).ToString("X4")))
                                        f.Button5.PerformClick()
+                                       ' Polling with the block count cleared skips the read.
+                                       f.TexNBlock.Text = ""
+                                       f.Button5.PerformClick()
+                                       Ui.WaitFor(Function() False, 1.2)
+                                       f.Button5.PerformClick()
                                        Environment.SetEnvironmentVariable("CR95HF_TAG", Nothing)
                                        f.Button1.PerformClick()
                                        Assert.Equal("Warning : RF_PROGRAMMER not connected", f.txtUSBconnectAnswer.Text)

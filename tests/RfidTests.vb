@@ -1,3 +1,5 @@
+Imports System.Linq
+
 Public Class RfidTests
     <Fact>
     Public Sub Crc16IsTheModbusCrc()
@@ -17,6 +19,10 @@ Public Class RfidTests
             Dim data(7) As Byte
             Assert.Equal(0, RFID.ReadMultiBlock(300, 2, data, label, label, 1))
             Assert.Equal(New Byte() {1, 2, 3, 4, 5, 6, 7, 8}, data)
+            ' The block count goes out in hex, as the address does.
+            Dim many(4 * 26 - 1) As Byte
+            Assert.Equal(0, RFID.ReadMultiBlock(300, 26, many, label, label, 1))
+            Assert.Equal(data, many.Take(8))
             Assert.Equal(0, RFID.WriteSingleBlock(301, New Byte() {9, 10, 11, 12}, 0, 1))
             Assert.Equal(New Byte() {1, 2, 3, 4, 9, 10, 11, 12}, Tags.Block(300, 2))
         Finally

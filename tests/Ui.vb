@@ -8,11 +8,15 @@ Imports System.Threading
 ''' </summary>
 Public Module Ui
     Private host As Form
+    Private tickFailure As Exception
 
     Public Sub Run(ByVal body As Action)
         If host Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim t As New Thread(Sub()
+                                    ' An exception in an event handler, a timer tick say, fails the test
+                                    ' that is running instead of opening the error dialog.
+                                    AddHandler Application.ThreadException, Sub(s, e) tickFailure = e.Exception
                                     host = New Form With {.ShowInTaskbar = False, .Opacity = 0}
                                     AddHandler host.Load, Sub() ready.Set()
                                     Application.Run(host)
@@ -33,6 +37,8 @@ Public Module Ui
                             failure = ex
                         End Try
                     End Sub)
+        If tickFailure IsNot Nothing Then failure = tickFailure
+        tickFailure = Nothing
         If failure IsNot Nothing Then Throw failure
     End Sub
 
