@@ -58,7 +58,7 @@ Public Class FormRUN
         If rkey Is Nothing Then
             ' The parent key is created first, then the child key. The new key stores Celsius =
             ' True to match RadioButton1, which is checked by default in the designer.
-            rkey = Registry.CurrentUser.CreateSubKey("Jalvinex")
+            Registry.CurrentUser.CreateSubKey("Jalvinex").Close()
             rkey = Registry.CurrentUser.CreateSubKey("Jalvinex\\RFProgrammer")
 
             rkey.SetValue("Celsius", True)
@@ -74,6 +74,7 @@ Public Class FormRUN
                 RadioButton2.Checked = True
             End If
         End If
+        rkey.Close()
     End Sub
 
     Private Sub RadioButton1_Click(sender As System.Object, e As System.EventArgs) Handles RadioButton1.Click
@@ -82,12 +83,14 @@ Public Class FormRUN
         ' This relies on Load having created the key. The radio handlers never create it
         ' themselves.
         rkey.SetValue("Celsius", True)
+        rkey.Close()
     End Sub
 
     Private Sub RadioButton2_Click(sender As System.Object, e As System.EventArgs) Handles RadioButton2.Click
         celsius = False
         Dim rkey As RegistryKey = Registry.CurrentUser.OpenSubKey("Jalvinex\\RFProgrammer", True)
         rkey.SetValue("Celsius", False)
+        rkey.Close()
     End Sub
 
     Private Sub TimerUSB_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerUSB.Tick
@@ -157,7 +160,7 @@ Public Class FormRUN
                                 TimerUSB.Enabled = False
                                 FormPTC.ShowDialog()
                                 TimerUSB.Enabled = True
-                                FormRTD.Close()
+                                FormPTC.Close()
                                 Exit Sub
                             Else
                                 If BuffRFID_RD(0) = &H30 And BuffRFID_RD(1) = &H3A And BuffRFID_RD(2) = &H0 Then
@@ -183,7 +186,7 @@ Public Class FormRUN
                                         TimerUSB.Enabled = False
                                         FormTCRT_DIN.ShowDialog()
                                         TimerUSB.Enabled = True
-                                        FormRTDTCH.Close()
+                                        FormTCRT_DIN.Close()
                                         Exit Sub
                                     Else
                                         If BuffRFID_RD(0) = &H30 And BuffRFID_RD(1) = &H3D And BuffRFID_RD(2) = &H0 Then
