@@ -116,7 +116,7 @@ Public Class FormGrafici
             Case Is < 4000
                 Arotonda = 4000
             Case Else
-
+                Arotonda = (n \ 500 + 1) * 500
         End Select
     End Function
 

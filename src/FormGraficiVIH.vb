@@ -150,7 +150,8 @@ Public Class FormGraficiVIH
             Case Is < 4000
                 Arotonda = 4000
             Case Else
-
+                ' From 4000 on, the next multiple of 500 above n.
+                Arotonda = (n \ 500 + 1) * 500
         End Select
     End Function
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click

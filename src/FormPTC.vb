@@ -1220,7 +1220,7 @@ Public Class FormPTC
 
         ' Writes a rising ramp to blocks 64–183 (480 bytes). It has a zero header, meaning no
         ' rollover, and ends with the 80 00 marker at bytes 478–479. Each block is read back, and
-        ' a mismatch repeats the same block.
+        ' a mismatch or a failed read stops the ramp there.
         Dim memocm(479) As Byte
         Dim x As Integer = 220
         Dim add As Integer
@@ -1254,16 +1254,18 @@ Public Class FormPTC
             WriteSingleBlock(bl, memocm, add, 10)
 
             If ReadMultiBlock(bl, 1, ret, Me.StatusLabel, Me.StatusLabel, 10) = 0 Then
-                If Not (ret(0) = memocm(add)) Then Continue Do
-                If Not (ret(1) = memocm(add + 1)) Then Continue Do
-                If Not (ret(2) = memocm(add + 2)) Then Continue Do
-                If Not (ret(3) = memocm(add + 3)) Then Continue Do
+                If Not (ret(0) = memocm(add)) Then Exit Do
+                If Not (ret(1) = memocm(add + 1)) Then Exit Do
+                If Not (ret(2) = memocm(add + 2)) Then Exit Do
+                If Not (ret(3) = memocm(add + 3)) Then Exit Do
                 add = add + 4
                 bl = bl + 1
                 Me.LabelNREAD.Visible = True
                 Me.LabelNREAD.Text = add / 2
                 Me.LabelNREAD.Refresh()
 
+            Else
+                Exit Do
             End If
 
 

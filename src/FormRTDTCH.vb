@@ -1654,7 +1654,7 @@ Public Class FormRTDTCH
     ''' <summary>
     ''' Writes a test log to blocks 768 to 887 and reads each block back. Buff(0..3) = 0 marks the
     ''' log as not wrapped, and the closing 128, 0 is the end marker. The loop stops at the first
-    ''' mismatch, and a failed read retries the same block without limit.
+    ''' mismatch or failed read.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim Buff(479) As Byte
@@ -1699,6 +1699,7 @@ Public Class FormRTDTCH
                 LabelNREAD.Text = n / 2
                 LabelNREAD.Refresh()
             Else
+                Exit While
             End If
 
         End While
