@@ -6,7 +6,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 ''' </summary>
 Public Class FormGraficiVIH
 
-    Private Sub FormGrafici_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormGraficiVIH_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' deg is both the title text and the series key, so every Series(deg) lookup below depends
         ' on it.
         Dim deg As String = Nothing

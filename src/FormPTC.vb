@@ -24,11 +24,11 @@ Public Class FormPTC
     Dim readok = 0
     Dim nread = 0
 
-    Private Sub FormPT100RFID_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormPTC_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub FormPT100RFID_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormPTC_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Ticks run on the UI thread, so the first one cannot arrive before the setup below has
         ' finished.

@@ -26,11 +26,11 @@ Public Class FormRTD
     ''' Index of the first end marker in a wrapped log. 0 also means none was found.
     ''' </summary>
     Dim PosEndPoint As Integer = 0
-    Private Sub FormPT100RFID_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormRTD_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub FormPT100RFID_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormRTD_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         TimerUSB.Enabled = True
 
         RFID.InitVariabiliRTD()
@@ -995,7 +995,7 @@ Public Class FormRTD
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
+    Private Sub ButtonLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
         Process.Start("http://www.brand.example")
     End Sub
 

@@ -28,11 +28,11 @@ Public Class FormRTDTCH
     Dim PosEndPoint As Integer = 0
     Dim readok = 0
     Dim nread = 0
-    Private Sub FormPT100RFID_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormRTDTCH_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub FormPT100RFID_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormRTDTCH_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         RFID.RTDTC = True
         TimerUSB.Enabled = True
 
@@ -1179,7 +1179,7 @@ Public Class FormRTDTCH
 
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
+    Private Sub ButtonLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
         Process.Start("http://www.brand.example")
     End Sub
 

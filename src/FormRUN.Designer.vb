@@ -41,7 +41,7 @@ Partial Class FormRUN
         Me.RadioButton1 = New System.Windows.Forms.RadioButton()
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button5 = New System.Windows.Forms.Button()
-        Me.ButtonYouTube = New System.Windows.Forms.Button()
+        Me.ButtonLogo = New System.Windows.Forms.Button()
         CType(Me.PictureBoxRfid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBox1.SuspendLayout()
         Me.SuspendLayout()
@@ -218,24 +218,24 @@ Partial Class FormRUN
         Me.Button5.Text = "2000.35.017"
         Me.Button5.UseVisualStyleBackColor = True
         '
-        'ButtonYouTube
+        'ButtonLogo
         '
-        Me.ButtonYouTube.BackColor = System.Drawing.Color.White
-        Me.ButtonYouTube.Image = CType(resources.GetObject("ButtonYouTube.Image"), System.Drawing.Image)
-        Me.ButtonYouTube.Location = New System.Drawing.Point(392, 91)
-        Me.ButtonYouTube.Name = "ButtonYouTube"
-        Me.ButtonYouTube.Size = New System.Drawing.Size(178, 54)
-        Me.ButtonYouTube.TabIndex = 59
-        Me.ButtonYouTube.Text = "NFC Android MyJalvinex"
-        Me.ButtonYouTube.TextAlign = System.Drawing.ContentAlignment.BottomCenter
-        Me.ButtonYouTube.UseVisualStyleBackColor = False
+        Me.ButtonLogo.BackColor = System.Drawing.Color.White
+        Me.ButtonLogo.Image = CType(resources.GetObject("ButtonLogo.Image"), System.Drawing.Image)
+        Me.ButtonLogo.Location = New System.Drawing.Point(392, 91)
+        Me.ButtonLogo.Name = "ButtonLogo"
+        Me.ButtonLogo.Size = New System.Drawing.Size(178, 54)
+        Me.ButtonLogo.TabIndex = 59
+        Me.ButtonLogo.Text = "NFC Android MyJalvinex"
+        Me.ButtonLogo.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ButtonLogo.UseVisualStyleBackColor = False
         '
         'FormRUN
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(574, 285)
-        Me.Controls.Add(Me.ButtonYouTube)
+        Me.Controls.Add(Me.ButtonLogo)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.GroupBox1)
@@ -280,5 +280,5 @@ Partial Class FormRUN
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents Button5 As System.Windows.Forms.Button
-    Friend WithEvents ButtonYouTube As System.Windows.Forms.Button
+    Friend WithEvents ButtonLogo As System.Windows.Forms.Button
 End Class

@@ -33,14 +33,14 @@ Public Class FormRUN
         Button4.Text = "TXDIN401"
         Button5.Text = "TXDIN402"
 
-        ButtonYouTube.Text = ""
-        ButtonYouTube.Visible = True
+        ButtonLogo.Text = ""
+        ButtonLogo.Visible = True
 
         the_bigo_logo = New Bitmap(My.Resources.ResourceFile.omega_logo)
         ' With the designer size of 178 x 54, the logo becomes 158 x 34, leaving a 10 px margin on
         ' each side.
-        the_smallo_logo = New Bitmap(the_bigo_logo, ButtonYouTube.Width - 20, ButtonYouTube.Height - 20)               'trick to resize image
-        ButtonYouTube.Image = the_smallo_logo
+        the_smallo_logo = New Bitmap(the_bigo_logo, ButtonLogo.Width - 20, ButtonLogo.Height - 20)               'trick to resize image
+        ButtonLogo.Image = the_smallo_logo
 
         If (LogoPix = False) Then
             Me.Text = strProgVer + " V4.2_30032023"
@@ -329,7 +329,7 @@ Public Class FormRUN
         Close()
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonYouTube.Click
+    Private Sub ButtonLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
         Process.Start("https://www.vendor.example")
     End Sub
 End Class

@@ -39,11 +39,11 @@ Public Class FormTCRT_DIN
     Dim  readok = 0
     Dim nread = 0
 
-    Private Sub FormPT100RFID_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormTCRT_DIN_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub FormPT100RFID_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormTCRT_DIN_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
         RFID.RTDTC = True
@@ -1265,7 +1265,7 @@ Public Class FormTCRT_DIN
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         System.Diagnostics.Process.Start("http://youtu.be/LIDY1ViMqDU")
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
+    Private Sub ButtonLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
         System.Diagnostics.Process.Start("http://www.vendor.example")
     End Sub
 

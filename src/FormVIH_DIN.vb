@@ -943,7 +943,7 @@ Public Class FormVIH_DIN
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         System.Diagnostics.Process.Start("http://youtu.be/LIDY1ViMqDU")
     End Sub
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
+    Private Sub ButtonLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLogo.Click
         System.Diagnostics.Process.Start("http://www.vendor.example")
     End Sub
 
