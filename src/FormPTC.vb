@@ -135,7 +135,7 @@ Public Class FormPTC
                         Me.LabelRDOK.Visible = True
                         Me.PictureBoxRfid.Visible = False
                         Me.LabelRDOK.Text = "READ OK"
-                        Me.LabelRDOK.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+                        Me.LabelRDOK.BackColor = Color.FromArgb(128, 255, 128)
                         Me.LabelSN.Visible = True
                         Me.LabelSN.Text = "SN: " & UID
 

@@ -107,11 +107,11 @@ Public Class FormRFID
 
         ris = &HFFFF
         For Cont = 0 To NByte - 1
-            ris = CUInt(ris) Xor CUInt(Buffer(Cont))
+            ris = ris Xor Buffer(Cont)
             For Cont1 = 0 To 7
                 If ((ris And &H1) <> 0) Then
                     ris = ris >> 1
-                    ris = CUInt(ris) Xor CUInt(&HA001)
+                    ris = ris Xor &HA001
                 Else
                     ris = ris >> 1
                 End If

@@ -153,7 +153,7 @@ Public Class FormRTD
                         LabelRDOK.Visible = True
                         PictureBoxRfid.Visible = False
                         LabelRDOK.Text = "READ OK"
-                        LabelRDOK.BackColor = Color.FromArgb((CType(CType(128, Byte), Integer)), (CType(CType(255, Byte), Integer)), (CType(CType(128, Byte), Integer)))
+                        LabelRDOK.BackColor = Color.FromArgb(128, 255, 128)
                         LabelSN.Visible = True
                         LabelSN.Text = "SN: " & RFID.UID
 

@@ -161,7 +161,7 @@ Public Class FormRTDTCH
                         LabelRDOK.Visible = True
                         PictureBoxRfid.Visible = False
                         LabelRDOK.Text = "READ OK"
-                        LabelRDOK.BackColor = Color.FromArgb((CType(CType(128, Byte), Integer)), (CType(CType(255, Byte), Integer)), (CType(CType(128, Byte), Integer)))
+                        LabelRDOK.BackColor = Color.FromArgb(128, 255, 128)
                         LabelSN.Visible = True
                         LabelSN.Text = "SN: " & RFID.UID
 
@@ -1681,7 +1681,7 @@ Public Class FormRTDTCH
         n = 0
 
         Dim Nblock As Integer = 768
-        Dim BuffRFID_R((4 - 1)) As Byte
+        Dim BuffRFID_R(3) As Byte
         While (Nblock <= 887)
 
             RFID.WriteSingleBlock(Nblock, Buff, n, 10)
