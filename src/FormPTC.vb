@@ -451,7 +451,6 @@ Public Class FormPTC
 
         ' The results of the single-block writes are not acted on and True is always returned. The
         ' caller's read-back and compare decides success.
-        Dim ret As Boolean = False
 
         Me.PictureBoxRfid.Visible = False
         Me.PictureBoxRfid.Refresh()
@@ -600,7 +599,6 @@ Public Class FormPTC
     Function compArrayByte(ByVal arr1 As Byte(), ByVal arr2 As Byte()) As Boolean
 
 
-        Dim ret As Boolean = False
 
         For n As Integer = 0 To arr1.Length - 1
 
@@ -608,9 +606,7 @@ Public Class FormPTC
 
         Next
 
-        ret = True
-
-        Return ret
+        Return True
 
 
     End Function

@@ -416,7 +416,6 @@ Public Class FormRTD
     ''' are not checked and the function always returns True.
     ''' </summary>
     Function ScriviSuTag(ByVal ntent As Integer) As Boolean
-        Dim scrivi As Boolean = False
 
         PictureBoxRfid.Visible = False
         PictureBoxRfid.Refresh()
@@ -466,10 +465,9 @@ Public Class FormRTD
 
         LabelRDOK.Text = "WRITE -------"
         LabelRDOK.Refresh()
-        scrivi = True
 
 
-        Return scrivi
+        Return True
 
     End Function
 

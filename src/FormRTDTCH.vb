@@ -442,7 +442,6 @@ Public Class FormRTDTCH
     ''' are not checked and the function always returns True.
     ''' </summary>
     Function ScriviSuTag(ByVal ntent As Integer) As Boolean
-        Dim scrivi As Boolean = False
 
         PictureBoxRfid.Visible = False
         PictureBoxRfid.Refresh()
@@ -492,10 +491,9 @@ Public Class FormRTDTCH
 
         LabelRDOK.Text = "WRITE -------"
         LabelRDOK.Refresh()
-        scrivi = True
 
 
-        Return scrivi
+        Return True
 
     End Function
 

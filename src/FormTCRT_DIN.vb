@@ -425,8 +425,6 @@ Public Class FormTCRT_DIN
     ''' repaint until the tick ends. The per-block results are not checked.
     ''' </summary>
     Public Function ScriviSuTag(ByVal ntent As Integer) As Boolean
-        Dim result As Boolean = False
-
         PictureBoxRfid.Visible = False
         PictureBoxRfid.Refresh()
         LabelRDOK.Visible = True
@@ -476,8 +474,7 @@ Public Class FormTCRT_DIN
         LabelRDOK.Text = "WRITE -------"
         LabelRDOK.Refresh()
 
-        result = True
-        Return result
+        Return True
     End Function
 
     ''' <summary>
@@ -566,14 +563,11 @@ Public Class FormTCRT_DIN
     ''' at the first difference.
     ''' </summary>
     Public Function compArrayByte(ByVal arr1 As Byte(), ByVal arr2 As Byte()) As Boolean
-        Dim result As Boolean = False
-
         For n As Integer = 0 To arr1.Length - 1
             If arr1(n) <> arr2(n) Then Exit Function
         Next
 
-        result = True
-        Return result
+        Return True
     End Function
 
 
