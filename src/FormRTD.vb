@@ -66,9 +66,9 @@ Public Class FormRTD
             Text = "TX401 V4.1"
             ButtonLogo.Visible = True
 
-            Dim flag As Bitmap = New Bitmap(My.Resources.ResourceFile.omega_logo)
-            Dim flagNew As Bitmap = New Bitmap(flag, ButtonLogo.Width - 20, ButtonLogo.Height - 20)                    'button
-            ButtonLogo.Image = flagNew
+            Dim Img As Bitmap = New Bitmap(My.Resources.ResourceFile.omega_logo)
+            Dim resizeImg As Bitmap = New Bitmap(Img, ButtonLogo.Width - 20, ButtonLogo.Height - 20)                    'button
+            ButtonLogo.Image = resizeImg
 
             PictureBoxRfid.Image = My.Resources.ResourceFile.Animazione_Neutra
         Else
@@ -269,8 +269,7 @@ Public Class FormRTD
 
         If RFIDMode = 3 Then
 
-            ' A four-block local buffer that hides the 24-byte field of the same name.
-            Dim BuffRFID_RD(15) As Byte
+            Dim ByteData(15) As Byte
             Dim Nblock As Integer = 768
             Dim act As Integer = 1
             Dim n As Integer = 0
@@ -283,20 +282,20 @@ Public Class FormRTD
 
                 ' Each pass reads four blocks: 16 bytes, eight samples. A read that fails after
                 ' its retries ends the download.
-                If RFID.ReadMultiBlock(Nblock, 4, BuffRFID_RD, StatusLabel, StatusLabel, 10) = 0 Then
+                If RFID.ReadMultiBlock(Nblock, 4, ByteData, StatusLabel, StatusLabel, 10) = 0 Then
                     ' The first read starts with the log header. Bytes 0-1 are the wrap flag and
                     ' bytes 2-3 are not taken as a sample, so this pass yields six samples and
                     ' later passes yield eight. 6 + 318 * 8 = 2550 samples, which fits the 2552
                     ' slots.
                     If Nblock = 768 Then
-                        If BuffRFID_RD(0) = 0 And BuffRFID_RD(1) = 0 Then
+                        If ByteData(0) = 0 And ByteData(1) = 0 Then
                             Rol = False
                         Else
                             Rol = True
                         End If
                         ' 255,255 is taken as no log on the device. The download is dropped and
                         ' read mode resumes.
-                        If BuffRFID_RD(0) = 255 And BuffRFID_RD(1) = 255 Then
+                        If ByteData(0) = 255 And ByteData(1) = 255 Then
                             ProgressBarData.Visible = False
                             ButtonGraf.Enabled = False
                             ButtonReadData.Visible = False
@@ -307,36 +306,36 @@ Public Class FormRTD
                         End If
                     Else
                     
-                        RFID.LogTemp(n) = convInDouble(BuffRFID_RD(0), BuffRFID_RD(1))
+                        RFID.LogTemp(n) = convInDouble(ByteData(0), ByteData(1))
                         If EndPoint(n) Then Exit While
                         
 
-                        RFID.LogTemp(n) = convInDouble(BuffRFID_RD(2), BuffRFID_RD(3))
+                        RFID.LogTemp(n) = convInDouble(ByteData(2), ByteData(3))
                         If EndPoint(n) Then Exit While
                       
 
                     End If
 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(4), BuffRFID_RD(5))
+                    RFID.LogTemp(n) = convInDouble(ByteData(4), ByteData(5))
                     If EndPoint(n) Then Exit While
                  
 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(6), BuffRFID_RD(7))
+                    RFID.LogTemp(n) = convInDouble(ByteData(6), ByteData(7))
                     If EndPoint(n) Then Exit While
                 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(8), BuffRFID_RD(9))
+                    RFID.LogTemp(n) = convInDouble(ByteData(8), ByteData(9))
                     If EndPoint(n) Then Exit While
                  
 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(10), BuffRFID_RD(11))
+                    RFID.LogTemp(n) = convInDouble(ByteData(10), ByteData(11))
                     If EndPoint(n) Then Exit While
                   
 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(12), BuffRFID_RD(13))
+                    RFID.LogTemp(n) = convInDouble(ByteData(12), ByteData(13))
                     If EndPoint(n) Then Exit While
 
 
-                    RFID.LogTemp(n) = convInDouble(BuffRFID_RD(14), BuffRFID_RD(15))
+                    RFID.LogTemp(n) = convInDouble(ByteData(14), ByteData(15))
                     If EndPoint(n) Then Exit While
                    
 

@@ -21,10 +21,10 @@ Public Class FormRUN
         Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT")
         Thread.CurrentThread.CurrentUICulture = New CultureInfo("it-IT")
 
-        Dim the_bigo_logo, the_smallo_logo As Bitmap
-        Dim strProgVer As Object
+        Dim Img, resizeImg As Bitmap
+        Dim strProgName As String
 
-        strProgVer = Path.GetFileNameWithoutExtension(Application.ExecutablePath)
+        strProgName = Path.GetFileNameWithoutExtension(Application.ExecutablePath)
 
         Button1.Text = "TX401"
         Button2.Text = "TX402"
@@ -36,18 +36,18 @@ Public Class FormRUN
         ButtonLogo.Text = ""
         ButtonLogo.Visible = True
 
-        the_bigo_logo = New Bitmap(My.Resources.ResourceFile.omega_logo)
+        Img = New Bitmap(My.Resources.ResourceFile.omega_logo)
         ' With the designer size of 178 x 54, the logo becomes 158 x 34, leaving a 10 px margin on
         ' each side.
-        the_smallo_logo = New Bitmap(the_bigo_logo, ButtonLogo.Width - 20, ButtonLogo.Height - 20)               'trick to resize image
-        ButtonLogo.Image = the_smallo_logo
+        resizeImg = New Bitmap(Img, ButtonLogo.Width - 20, ButtonLogo.Height - 20)               'trick to resize image
+        ButtonLogo.Image = resizeImg
 
         If (LogoPix = False) Then
-            Me.Text = strProgVer + " V4.2_30032023"
+            Me.Text = strProgName + " V4.2_30032023"
             Me.Text = Me.Text & "  ->  TX400-RFID"
             PictureBoxRfid.Image = My.Resources.ResourceFile.Animazione_Neutra
         Else
-            Me.Text = strProgVer + " V4.2_30032023"
+            Me.Text = strProgName + " V4.2_30032023"
             PictureBoxRfid.Image = My.Resources.ResourceFile.Animazione_Jalvinex
         End If
 
