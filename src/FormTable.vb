@@ -103,8 +103,8 @@ Public Class FormTable
 
     Private Sub FormTable_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim selectedRowData As String()
-        Dim step1 As Object = 0
-        Dim limit As Object = 0
+        Dim inputType As Integer = 0
+        Dim limit As Integer = 0
 
         DataGridView1.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopCenter
         DataGridView1.Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.TopCenter
@@ -114,20 +114,20 @@ Public Class FormTable
 
         DataGridView1.Columns(1).HeaderText = "OUTPUT (mA)"
         If ConfRDvih.conf_rtd = 0 Then
-            step1 = 0
+            inputType = 0
             ' With two columns, Length / 2 - 1 is the last row index. For example, 6 elements
             ' gives 2.
             limit = TabLinV.Length / 2 - 1
             DataGridView1.Columns(0).HeaderText = "INPUT (V)"
         End If
         If ConfRDvih.conf_rtd = 1 Then
-            step1 = 1
+            inputType = 1
             limit = TabLinI.Length / 2 - 1
             DataGridView1.Columns(0).HeaderText = "INPUT (mA)"
         End If
         If ConfRDvih.conf_rtd = 2 Then
             limit = TabLinO.Length / 2 - 1
-            step1 = 2
+            inputType = 2
             DataGridView1.Columns(0).HeaderText = "INPUT (Ohm)"
         End If
 
@@ -145,7 +145,7 @@ Public Class FormTable
         End If
 
         For j As Integer = 0 To limit
-            Select Case step1
+            Select Case inputType
                 Case 0
                     selectedRowData = New String() {Format(TabLinV(j, 1) / 1000, "0.000"), Format(TabLinV(j, 0) / 1000, "0.000")}
                 Case 1

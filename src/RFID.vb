@@ -517,8 +517,8 @@ Public Module RFID
         Dim copia, i, esito As Integer
         Dim myinfo As String
         Dim stringa As String = ""
-        Dim freedom As String = ""
-        Dim rc As Object
+        Dim uidReversed As String = ""
+        Dim infoLen As Integer
         ReadUID = ""
         If UsbOpen() = False Then
             Exit Function
@@ -533,24 +533,24 @@ Public Module RFID
                     stringa = stringa.Substring(8, 16)
                     ' Reverses the byte order: "0011223344556677" becomes "7766554433221100".
                     For copia = 0 To 7
-                        freedom = freedom & (stringa.Substring(14 - copia * 2, 2))
+                        uidReversed = uidReversed & (stringa.Substring(14 - copia * 2, 2))
                     Next
                     myinfo = ReadSystemInfo()
-                    rc = Len(myinfo)
-                    If rc = 14 Then
+                    infoLen = Len(myinfo)
+                    If infoLen = 14 Then
                         newic = True
                         Exit For
                     End If
-                    If rc = 42 Then
+                    If infoLen = 42 Then
                         newic = False
                         Exit For
                     End If
-                    freedom = ""
+                    uidReversed = ""
                     Exit For
                 End If
             End If
         Next
-        ReadUID = freedom
+        ReadUID = uidReversed
     End Function
 
     Public convfar As Boolean = False
