@@ -1,7 +1,6 @@
 Imports System
 Imports System.Text
 Imports System.IO.Ports
-Imports RF_Programmer.Util
 
 Public Class FormRFID
     ''' <summary>
