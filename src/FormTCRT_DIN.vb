@@ -164,7 +164,7 @@ Public Class FormTCRT_DIN
                 ' bytes 18-19 read high byte first, e.g. 0x12,0x34 is 4660.
                 If RFID.ReadMultiBlock(32, 6, BuffRFID_RD, StatusLabel, StatusLabel, 10) = 0 Then
                     Dim chck As UInt16 = RFID.CalcolaCheckCRC16(BuffRFID_RD, 18)
-                    If chck = 256 * CInt(BuffRFID_RD(18)) + CInt(BuffRFID_RD(19)) Then
+                    If chck = 256 * BuffRFID_RD(18) + BuffRFID_RD(19) Then
 
                         LabelRDOK.Visible = True
                         PictureBoxRfid.Visible = False
@@ -488,7 +488,7 @@ Public Class FormTCRT_DIN
 
         If RFID.ReadMultiBlock(0, 5, BuffHead, StatusLabel, StatusLabel, 10) = 0 Then
             Dim chck As UInt16 = RFID.CalcolaCheckCRC16(BuffHead, 16)
-            If chck = 256 * CInt(BuffHead(16)) + CInt(BuffHead(17)) Then
+            If chck = 256 * BuffHead(16) + BuffHead(17) Then
 
                 If BuffHead(0) = &H30 And BuffHead(1) = &H3C And BuffHead(2) = &H0 Then
 
@@ -526,9 +526,9 @@ Public Class FormTCRT_DIN
     Function convInDouble(ByVal hi As Byte, ByVal lo As Byte) As Double
 
         If hi < 128 Then
-            Return (CInt(hi) * 256 + CInt(lo)) / 10
+            Return (hi * 256 + lo) / 10
         Else
-            Return ((CInt(hi And &H7F) * 256) + CInt(lo) - 32768) / 10
+            Return ((hi And &H7F) * 256 + lo - 32768) / 10
         End If
 
 
@@ -581,7 +581,7 @@ Public Class FormTCRT_DIN
         If (RFID.ReadMultiBlock(32, 6, ByteData, StatusLabel, StatusLabel, 100) = 0) Then
 
             chck = RFID.CalcolaCheckCRC16(ByteData, 18)
-            If chck = 256 * CInt(ByteData(18)) + CInt(ByteData(19)) Then
+            If chck = 256 * ByteData(18) + ByteData(19) Then
                 Return 0
             Else
                 Return 1
@@ -611,36 +611,36 @@ Public Class FormTCRT_DIN
 
         ' Currents are stored in microamps. Example: 4.000 mA is 4000 = 0x0FA0, giving bytes 0x0F
         ' and 0xA0.
-        BuffRFID_WR(2) = CInt(RFID.ConfWR.start_i >> 8)
-        BuffRFID_WR(3) = CInt(RFID.ConfWR.start_i And &HFF)
+        BuffRFID_WR(2) = RFID.ConfWR.start_i >> 8
+        BuffRFID_WR(3) = RFID.ConfWR.start_i And &HFF
 
-        BuffRFID_WR(4) = CInt(RFID.ConfWR.stop_i >> 8)
-        BuffRFID_WR(5) = CInt(RFID.ConfWR.stop_i And &HFF)
+        BuffRFID_WR(4) = RFID.ConfWR.stop_i >> 8
+        BuffRFID_WR(5) = RFID.ConfWR.stop_i And &HFF
 
         ' Both branches pack the same way; the x10 or x100 scale for mV is applied in
         ' SetaDatiPar_DaGUI. The And &HFF keeps the low 16 bits. Example: -200.0 is -2000, giving
         ' bytes 0xF8 and 0x30.
         If RFID.ConfWR.conf_rtd = 11 Then 'in milliVolt
             BuffRFID_WR(6) = (RFID.ConfWR.start_t >> 8) And &HFF
-            BuffRFID_WR(7) = CInt(RFID.ConfWR.start_t) And &HFF
+            BuffRFID_WR(7) = RFID.ConfWR.start_t And &HFF
             BuffRFID_WR(8) = (RFID.ConfWR.stop_t >> 8) And &HFF
-            BuffRFID_WR(9) = CInt(RFID.ConfWR.stop_t) And &HFF
+            BuffRFID_WR(9) = RFID.ConfWR.stop_t And &HFF
         Else
             BuffRFID_WR(6) = (RFID.ConfWR.start_t >> 8) And &HFF
-            BuffRFID_WR(7) = CInt(RFID.ConfWR.start_t) And &HFF
+            BuffRFID_WR(7) = RFID.ConfWR.start_t And &HFF
             BuffRFID_WR(8) = (RFID.ConfWR.stop_t >> 8) And &HFF
-            BuffRFID_WR(9) = CInt(RFID.ConfWR.stop_t) And &HFF
+            BuffRFID_WR(9) = RFID.ConfWR.stop_t And &HFF
         End If
 
         ' The gain is stored offset around 32768; see SetaDatiPar_DaGUI.
-        BuffRFID_WR(10) = CInt(RFID.ConfWR.m_temp >> 8)
-        BuffRFID_WR(11) = CInt(RFID.ConfWR.m_temp And &HFF)
+        BuffRFID_WR(10) = RFID.ConfWR.m_temp >> 8
+        BuffRFID_WR(11) = RFID.ConfWR.m_temp And &HFF
 
         BuffRFID_WR(12) = (RFID.ConfWR.q_temp >> 8) And &HFF
-        BuffRFID_WR(13) = CInt(RFID.ConfWR.q_temp) And &HFF
+        BuffRFID_WR(13) = RFID.ConfWR.q_temp And &HFF
 
-        BuffRFID_WR(14) = CInt(RFID.ConfWR.timelog >> 8)
-        BuffRFID_WR(15) = CInt(RFID.ConfWR.timelog And &HFF)
+        BuffRFID_WR(14) = RFID.ConfWR.timelog >> 8
+        BuffRFID_WR(15) = RFID.ConfWR.timelog And &HFF
 
 
         ' Bytes 16-17 depend only on the sensor code in byte 0, so byte 0 must be set before this.
@@ -652,8 +652,8 @@ Public Class FormTCRT_DIN
         ' is stored high byte first to match the checks in the read paths.
         Dim check As UInt16 = RFID.CalcolaCheckCRC16(BuffRFID_WR, 18)
 
-        BuffRFID_WR(18) = CInt(check >> 8)
-        BuffRFID_WR(19) = CInt(check And &HFF)
+        BuffRFID_WR(18) = check >> 8
+        BuffRFID_WR(19) = check And &HFF
 
         ' The padding fills the sixth 4-byte block. It is also part of the byte-for-byte read-back
         ' compare in write mode.
@@ -997,8 +997,8 @@ Public Class FormTCRT_DIN
             Par.conf_tc = 3
         End If
 
-        Par.start_i = 256 * CInt(BufRfid(2)) + CInt(BufRfid(3))
-        Par.stop_i = 256 * CInt(BufRfid(4)) + CInt(BufRfid(5))
+        Par.start_i = 256 * BufRfid(2) + BufRfid(3)
+        Par.stop_i = 256 * BufRfid(4) + BufRfid(5)
 
 
         Par.start_t = BufRfid(6)
@@ -1007,12 +1007,12 @@ Public Class FormTCRT_DIN
         Par.stop_t = BufRfid(8)
         Par.stop_t = (Par.stop_t << 8) Or BufRfid(9)
 
-        Par.m_temp = 256 * CInt(BufRfid(10)) + CInt(BufRfid(11))
+        Par.m_temp = 256 * BufRfid(10) + BufRfid(11)
 
         Par.q_temp = BufRfid(12) 
         Par.q_temp = (Par.q_temp << 8) Or BufRfid(13)
 
-        Par.timelog = 256 * CInt(BufRfid(14)) + CInt(BufRfid(15))
+        Par.timelog = 256 * BufRfid(14) + BufRfid(15)
 
     End Sub
 

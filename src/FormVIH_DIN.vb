@@ -139,7 +139,7 @@ Public Class FormVIH_DIN
 
                     My.Computer.Audio.Play(My.Resources.ResourceFile.Windows_Ding, AudioPlayMode.Background)
                     InserisciTAG(True)
-                    oldchck = 256 * CInt(BuffRFID_RD(18)) + CInt(BuffRFID_RD(19))
+                    oldchck = 256 * BuffRFID_RD(18) + BuffRFID_RD(19)
                     ' After a result the poll slows to 1500 ms (2000 ms after a failed write).
                     ' It returns to 100 ms only once no tag is seen.
                     TimerUSB.Interval = 1500
@@ -389,7 +389,7 @@ Public Class FormVIH_DIN
 
         If RFID.ReadMultiBlock(0, 6, BuffHead, StatusLabel, StatusLabel, 10) = 0 Then
             Dim chck As UInt16 = RFID.CalcolaCheckCRC16(BuffHead, 20)
-            If chck = 256 * CInt(BuffHead(20)) + CInt(BuffHead(21)) Then
+            If chck = 256 * BuffHead(20) + BuffHead(21) Then
 
                 If BuffHead(0) = &H30 And BuffHead(1) = &H3D And BuffHead(2) = &H0 Then
 
@@ -432,9 +432,9 @@ Public Class FormVIH_DIN
     Function convInDouble(ByVal hi As Byte, ByVal lo As Byte) As Double
 
         If hi < 128 Then
-            Return (CInt(hi) * 256 + CInt(lo)) / Scala(RFID.ConfRDvih.conf_rtd)
+            Return (hi * 256 + lo) / Scala(RFID.ConfRDvih.conf_rtd)
         Else
-            Return ((CInt(hi And &H7F) * 256) + CInt(lo) - 32768) / Scala(RFID.ConfRDvih.conf_rtd)
+            Return ((hi And &H7F) * 256 + lo - 32768) / Scala(RFID.ConfRDvih.conf_rtd)
         End If
 
     End Function
@@ -481,7 +481,7 @@ Public Class FormVIH_DIN
         If (RFID.ReadMultiBlock(32, 6, ByteData, StatusLabel, StatusLabel, 100) = 0) Then
 
             chck = RFID.CalcolaCheckCRC16(ByteData, 18)
-            If chck = 256 * CInt(ByteData(18)) + CInt(ByteData(19)) Then
+            If chck = 256 * ByteData(18) + ByteData(19) Then
                 Return 0
             Else
                 Return 1
@@ -498,7 +498,7 @@ Public Class FormVIH_DIN
     ''' </summary>
     Public Function ReadBlockTable(ByVal ByteData As Byte()) As Integer
         If (RFID.ReadMultiBlock(40, 11, ByteData, StatusLabel, StatusLabel, 100) = 0) Then
-            If RFID.CalcolaCheckCRC16(ByteData, 42) = 256 * CInt(ByteData(42)) + CInt(ByteData(43)) Then
+            If RFID.CalcolaCheckCRC16(ByteData, 42) = 256 * ByteData(42) + ByteData(43) Then
                 Return 0
             Else
                 Return 1
@@ -522,33 +522,33 @@ Public Class FormVIH_DIN
                           (RFID.ConfWRvih.conf_fil << 1))
 
         ' Currents are stored in microamps. Example: 4.000 mA is 4000 = 0x0FA0.
-        BuffRFID_WR(2) = CInt(RFID.ConfWRvih.start_i >> 8)
-        BuffRFID_WR(3) = CInt(RFID.ConfWRvih.start_i And &HFF)
-        BuffRFID_WR(4) = CInt(RFID.ConfWRvih.stop_i >> 8)
-        BuffRFID_WR(5) = CInt(RFID.ConfWRvih.stop_i And &HFF)
+        BuffRFID_WR(2) = RFID.ConfWRvih.start_i >> 8
+        BuffRFID_WR(3) = RFID.ConfWRvih.start_i And &HFF
+        BuffRFID_WR(4) = RFID.ConfWRvih.stop_i >> 8
+        BuffRFID_WR(5) = RFID.ConfWRvih.stop_i And &HFF
 
-        BuffRFID_WR(6) = CInt(RFID.ConfWRvih.start_vih >> 8)
-        BuffRFID_WR(7) = CInt(RFID.ConfWRvih.start_vih And &HFF)
-        BuffRFID_WR(8) = CInt(RFID.ConfWRvih.stop_vih >> 8)
-        BuffRFID_WR(9) = CInt(RFID.ConfWRvih.stop_vih And &HFF)
+        BuffRFID_WR(6) = RFID.ConfWRvih.start_vih >> 8
+        BuffRFID_WR(7) = RFID.ConfWRvih.start_vih And &HFF
+        BuffRFID_WR(8) = RFID.ConfWRvih.stop_vih >> 8
+        BuffRFID_WR(9) = RFID.ConfWRvih.stop_vih And &HFF
 
         ' The gain is stored offset around 32768; see SetaDatiPar_DaGUI.
-        BuffRFID_WR(10) = CInt(RFID.ConfWRvih.m_temp >> 8)
-        BuffRFID_WR(11) = CInt(RFID.ConfWRvih.m_temp And &HFF)
+        BuffRFID_WR(10) = RFID.ConfWRvih.m_temp >> 8
+        BuffRFID_WR(11) = RFID.ConfWRvih.m_temp And &HFF
 
         BuffRFID_WR(12) = (RFID.ConfWRvih.q_temp >> 8) And &HFF
-        BuffRFID_WR(13) = CInt(RFID.ConfWRvih.q_temp) And &HFF
+        BuffRFID_WR(13) = RFID.ConfWRvih.q_temp And &HFF
 
-        BuffRFID_WR(14) = CInt(RFID.ConfWRvih.timelog >> 8)
-        BuffRFID_WR(15) = CInt(RFID.ConfWRvih.timelog And &HFF)
+        BuffRFID_WR(14) = RFID.ConfWRvih.timelog >> 8
+        BuffRFID_WR(15) = RFID.ConfWRvih.timelog And &HFF
 
         BuffRFID_WR(16) = 0
         BuffRFID_WR(17) = 0
 
         ' The CRC covers bytes 0-17 only and is stored high byte first.
         Dim check As UInt16 = RFID.CalcolaCheckCRC16(BuffRFID_WR, 18)
-        BuffRFID_WR(18) = CInt(check >> 8)
-        BuffRFID_WR(19) = CInt(check And &HFF)
+        BuffRFID_WR(18) = check >> 8
+        BuffRFID_WR(19) = check And &HFF
 
         BuffRFID_WR(20) = 255
         BuffRFID_WR(21) = 255
@@ -585,8 +585,8 @@ Public Class FormVIH_DIN
             BuffTab_WR(4 + 4 * i) = Tab(i, 1) And &HFF
         Next
         Dim check As UInt16 = RFID.CalcolaCheckCRC16(BuffTab_WR, 42)
-        BuffTab_WR(42) = CInt(check >> 8)
-        BuffTab_WR(43) = CInt(check And &HFF)
+        BuffTab_WR(42) = check >> 8
+        BuffTab_WR(43) = check And &HFF
     End Sub
 
     ''' <summary>
@@ -597,8 +597,8 @@ Public Class FormVIH_DIN
         Dim Tab(NPunti - 1, 1) As Integer
 
         For i As Integer = 0 To NPunti - 1
-            Tab(i, 0) = 256 * CInt(BufTab(1 + 4 * i)) + CInt(BufTab(2 + 4 * i))
-            Tab(i, 1) = 256 * CInt(BufTab(3 + 4 * i)) + CInt(BufTab(4 + 4 * i))
+            Tab(i, 0) = 256 * BufTab(1 + 4 * i) + BufTab(2 + 4 * i)
+            Tab(i, 1) = 256 * BufTab(3 + 4 * i) + BufTab(4 + 4 * i)
         Next
         If tipo = 0 Then RFID.TabLinV = Tab
         If tipo = 1 Then RFID.TabLinI = Tab
@@ -767,16 +767,16 @@ Public Class FormVIH_DIN
         Par.conf_err = (BufRfid(1) And &HC0) >> 6
         Par.conf_rtd = BufRfid(0)
 
-        Par.start_i = 256 * CInt(BufRfid(2)) + CInt(BufRfid(3))
-        Par.stop_i = 256 * CInt(BufRfid(4)) + CInt(BufRfid(5))
-        Par.start_vih = 256 * CInt(BufRfid(6)) + CInt(BufRfid(7))
-        Par.stop_vih = 256 * CInt(BufRfid(8)) + CInt(BufRfid(9))
-        Par.m_temp = 256 * CInt(BufRfid(10)) + CInt(BufRfid(11))
+        Par.start_i = 256 * BufRfid(2) + BufRfid(3)
+        Par.stop_i = 256 * BufRfid(4) + BufRfid(5)
+        Par.start_vih = 256 * BufRfid(6) + BufRfid(7)
+        Par.stop_vih = 256 * BufRfid(8) + BufRfid(9)
+        Par.m_temp = 256 * BufRfid(10) + BufRfid(11)
 
         Par.q_temp = BufRfid(12)
         Par.q_temp = (Par.q_temp << 8) Or BufRfid(13)
 
-        Par.timelog = 256 * CInt(BufRfid(14)) + CInt(BufRfid(15))
+        Par.timelog = 256 * BufRfid(14) + BufRfid(15)
 
     End Sub
 
