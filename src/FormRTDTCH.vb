@@ -620,37 +620,37 @@ Public Class FormRTDTCH
         BuffRFID_WR(1) = ((RFID.ConfWR.conf_err << 6) Or (RFID.ConfWR.conf_comp << 4) Or (RFID.ConfWR.conf_log << 3)) Or (RFID.ConfWR.conf_fil << 1)
         ' start_i is in microamps. 4.000 mA is 4000, stored as 15, 160; 20.000 mA is 20000, stored
         ' as 78, 32.
-        BuffRFID_WR(2) = CUShort(RFID.ConfWR.start_i) >> 8
-        BuffRFID_WR(3) = CUShort(RFID.ConfWR.start_i And 255)
-        BuffRFID_WR(4) = CUShort(RFID.ConfWR.stop_i) >> 8
-        BuffRFID_WR(5) = CUShort(RFID.ConfWR.stop_i And 255)
+        BuffRFID_WR(2) = RFID.ConfWR.start_i >> 8
+        BuffRFID_WR(3) = RFID.ConfWR.start_i And 255
+        BuffRFID_WR(4) = RFID.ConfWR.stop_i >> 8
+        BuffRFID_WR(5) = RFID.ConfWR.stop_i And 255
         If RFID.ConfWR.conf_rtd = 11 Then
             ' Negative values are stored in two's complement: -200.0 °C is -2000, stored as 248,
             ' 48.
-            BuffRFID_WR(6) = (CShort(RFID.ConfWR.start_t) >> 8) And 255
-            BuffRFID_WR(7) = CShort(RFID.ConfWR.start_t And 255)
-            BuffRFID_WR(8) = (CShort(RFID.ConfWR.stop_t >> 8)) And 255
-            BuffRFID_WR(9) = CShort(RFID.ConfWR.stop_t And 255)
+            BuffRFID_WR(6) = (RFID.ConfWR.start_t >> 8) And 255
+            BuffRFID_WR(7) = RFID.ConfWR.start_t And 255
+            BuffRFID_WR(8) = (RFID.ConfWR.stop_t >> 8) And 255
+            BuffRFID_WR(9) = RFID.ConfWR.stop_t And 255
         Else
-            BuffRFID_WR(6) = (CShort(RFID.ConfWR.start_t) >> 8) And 255
-            BuffRFID_WR(7) = CShort(RFID.ConfWR.start_t And 255)
-            BuffRFID_WR(8) = (CShort(RFID.ConfWR.stop_t >> 8)) And 255
-            BuffRFID_WR(9) = CShort(RFID.ConfWR.stop_t And 255)
+            BuffRFID_WR(6) = (RFID.ConfWR.start_t >> 8) And 255
+            BuffRFID_WR(7) = RFID.ConfWR.start_t And 255
+            BuffRFID_WR(8) = (RFID.ConfWR.stop_t >> 8) And 255
+            BuffRFID_WR(9) = RFID.ConfWR.stop_t And 255
         End If
 
 
         ' Gain 1.0000 is stored as 32768, 1.0500 as 33268 and 0.8000 as 30768.
-        BuffRFID_WR(10) = CUShort(RFID.ConfWR.m_temp) >> 8
-        BuffRFID_WR(11) = CUShort(RFID.ConfWR.m_temp) And 255
-        BuffRFID_WR(12) = (CShort(RFID.ConfWR.q_temp >> 8)) And 255
-        BuffRFID_WR(13) = (CShort(RFID.ConfWR.q_temp)) And 255
-        BuffRFID_WR(14) = CUShort(RFID.ConfWR.timelog) >> 8
+        BuffRFID_WR(10) = RFID.ConfWR.m_temp >> 8
+        BuffRFID_WR(11) = RFID.ConfWR.m_temp And 255
+        BuffRFID_WR(12) = (RFID.ConfWR.q_temp >> 8) And 255
+        BuffRFID_WR(13) = RFID.ConfWR.q_temp And 255
+        BuffRFID_WR(14) = RFID.ConfWR.timelog >> 8
         BuffRFID_WR(15) = (RFID.ConfWR.timelog And 255)
         BuffRFID_WR(16) = Tabella(BuffRFID_WR(0), False)
         BuffRFID_WR(17) = Tabella(BuffRFID_WR(0), True)
         ' Must come after bytes 16-17 are set, since the CRC covers bytes 0 to 17.
         Dim ck As UShort = RFID.CalcolaCheckCRC16(BuffRFID_WR, 18)
-        BuffRFID_WR(18) = CUShort(ck >> 8)
+        BuffRFID_WR(18) = ck >> 8
         BuffRFID_WR(19) = (ck And 255)
         'ECC
         BuffRFID_WR(20) = 255
